@@ -394,7 +394,7 @@ Module TelGen
 
                             ' For modal cases SqF is the set of floor forces just built, not loads
                             ' from input.
-                            TelG.Ris(i).SqF = .F
+                            TelG.Ris(i).SqF = .F.Clone()
 
                             CarSoll(Info.DefTag, TelG.TraRig, nnod, TelG.V, TelG.KV, nast, _
                                         TelG.X, TelG.Y, SezCorr.A, SezCorr.AT, SezCorr.I, TelG.Easta, TelG.Gasta, _
