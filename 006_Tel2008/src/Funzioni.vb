@@ -131,10 +131,10 @@ Module Funzioni
             Dim NP, NI As Short
             Dim NF2AM, Aus As String
 
-            NF2AM = RevStringa(NF)
+            NF2AM = RevStringa(Replace(NF, "/", "\"))
             NP = Len(NF)
-            ' Searching the reversed string finds the last backslash. Only "\" separates folders,
-            ' and a path ending in "\" gives "".
+            ' Searching the reversed string finds the last separator ("\" or "/"), and a path
+            ' ending in one gives "".
             NI = InStr(NF2AM, "\")
             Aus = ""
             If NI = 0 Then
@@ -191,13 +191,13 @@ Module Funzioni
             Dim NP, NI As Short
             Dim NF2AM, Aus As String
 
-            NF2AM = RevStringa(NF)
+            NF2AM = RevStringa(Replace(NF, "/", "\"))
             NP = Len(NF)
             NI = InStr(NF2AM, "\")
 
             Aus = ""
-            ' NP-NI keeps everything before the last backslash. "C:\dir\f.txt" gives 12-6=6
-            ' characters, "C:\dir". With no backslash the result is "".
+            ' NP-NI keeps everything before the last separator. "C:\dir\f.txt" gives 12-6=6
+            ' characters, "C:\dir". With no separator the result is "".
             If NI > 0 Then Aus = Left(NF, NP - NI)
 
             PercorsoFile = Aus
