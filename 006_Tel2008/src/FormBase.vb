@@ -314,6 +314,7 @@ Public Class FormBase
             OutputExcel_Travi(TxtTRA, True, 0, TelR, SezCorr)
             If TelR.Wnkl Then OutputExcel_TraviFon(TxtTRA, False, 0, TelR, SezCorr)
             OutputExcel_Pilastri(TxtPIL, True, 0, TelR, SezCorr)
+            If Info.CalcRig Then OutputExcel_Rigidezze(TxtRIG, True, 0, TelR, SezCorr)
             OutputExcel_SpoTrav(TxtSPO, True, 0, TelG)
         ElseIf Info.Prog = "TELSPA" Then
             Dim FirstAst As Boolean = True, FirstPil As Boolean = True
