@@ -147,6 +147,7 @@ Module TelRet
             nc = TelR.nCar + 1
             TelR.nCar = nc
             ReDim Preserve TelR.Car(nc), TelR.IntestCar(nc)
+            TelR.Car(nc) = New CarRet
             TelR.IntestCar(nc) = ""
             EcoDati(TxtEco, "    Schema di carico n. " & nc, ER)
             With TelR.Car(nc)
@@ -623,7 +624,8 @@ Module TelRet
         Dim i, j As Integer, Pil As String
         If Indice <> 1 Then Return
         Titolo(Txt, T)
-        AggiungiRiga(Txt, "piano   pilastri   valore (" & Unita(Suff) & ")")
+        If Mappa Is AstaT Then Pil = "pilastri" Else Pil = "pilastro"
+        AggiungiRiga(Txt, "piano   " & Pil & "   valore (" & Unita(Suff) & ")")
         For i = TelR.Piani To 0 Step -1
             For j = 0 To UBound(Mappa, 2)
                 If Mappa(i, j) > 0 AndAlso Valori(i, j) <> 0 Then
