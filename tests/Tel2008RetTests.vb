@@ -84,9 +84,10 @@ T, 9, 6, 2
     End Function
 
     ' come ApriFileDati, senza la finestra; restituisce NoDati
-    Private Function Leggi(testo As String) As Boolean
+    Private Function Leggi(testo As String, Optional DefEst As Boolean = True) As Boolean
         Dim NoDati As Boolean
         ImpostazioniGenerali(Info)
+        Info.DefEst = DefEst
         Info.FI = Scrivi(testo)
         VerificaFileInput(Info.FI, Info.Prog, Info.Vers)
         ResetTesto(TxtInp)
@@ -333,6 +334,18 @@ G, 0, 0, 0, nulla, 1
     End Sub
 
     <Fact>
+    Public Sub TrascurandoLaDeformabilitaEstensionale()
+        ' nodi bloccati in verticale; i pilastri portano i carichi delle travi: 9 x 20 + 9 x 30 kN
+        Assert.False(Leggi(Portale, False))
+        Assert.Equal("010", TelG.V(1))
+        Calcola()
+        Assert.Equal(0, TelR.Ris(1).vy(2, 2))
+        Assert.Equal(-450, TelR.Ris(1).SN(1, 1) + TelR.Ris(1).SN(1, 2) + TelR.Ris(1).SN(1, 3), 6)
+        Assert.Equal(TelR.Ris(1).SN(1, 2), TelG.Ris(1).N2(9))
+        Assert.NotEqual(0, TelR.Ris(2).SN(1, 1))
+    End Sub
+
+    <Fact>
     Public Sub ErroriNeiDati()
         Using r As New Risponditore()
             ' tipo di sezione oltre il numero delle sezioni
@@ -350,9 +363,7 @@ R, 0.3, 0.3, 1
 1, 1
 "))
             ' trascurando la deformabilita' estensionale un ritto mancante non puo' reggere ritti
-            Info.DefEst = False
-            VerificaFileInput(Info.FI, Info.Prog, Info.Vers)
-            File.WriteAllText(Info.FI, "TELRET 5.1
+            Assert.True(Leggi("TELRET 5.1
 Errore
 1, 2
 1, 1
@@ -363,12 +374,7 @@ Errore
 R, 0.3, 0.3, 1
 1
 0
-")
-            ResetTesto(TxtInp)
-            LeggiDati(Info.FI, TxtInp.a, TxtInp.NumRighe)
-            Dim NoDati As Boolean
-            InterpretaDati(Info, TxtInp, TxtEco, TxtOut, NoDati)
-            Assert.True(NoDati)
+", False))
             Application.DoEvents()
             Assert.Contains("Esecuzione interrotta: tipo di sezione inaccettabile (travi del piano 1)", r.Messaggi)
             Assert.Contains("Esecuzione interrotta: il pilastro 1 manca all'interpiano 1 ma non a quelli superiori", r.Messaggi)

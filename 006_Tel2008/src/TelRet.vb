@@ -413,13 +413,21 @@ Module TelRet
         ReDim TelR.Ris(TelR.nCar), TelR.FMod(TelR.nCar)
         For c = 1 To TelR.nCar
             If TelG.Car(c).QN > 0 Or TelG.Car(c).QA > 0 Then
-                TelR.Ris(c) = ConvRis(TelR, TelG.Ris(c))
+                TelR.Ris(c) = ConvRis(TelR, TelG.Ris(c), True)
             ElseIf TelG.Car(c).MoAn Then
-                TelR.Ris(c) = ConvRis(TelR, TelG.Ris(c))
                 ReDim TelR.FMod(c).Rmod(TelG.Car(c).nMod)
-                For m = 1 To TelG.Car(c).nMod
-                    TelR.FMod(c).Rmod(m) = ConvRis(TelR, TelG.FMod(c).RMod(m))
-                Next
+                With TelG.FMod(c)
+                    For m = 1 To TelG.Car(c).nMod
+                        TelR.FMod(c).Rmod(m) = ConvRis(TelR, .RMod(m), True)
+                    Next
+                    ' con N dei pilastri cambiato nei modi (vedi ConvRis), di nuovo l'inviluppo
+                    If Not Info.DefEst And Info.SovrCQC Then
+                        TelG.Ris(c) = SovrapposizioneCQC(.RMod, 0, 0, 0, 0, 0, TelG.Car(c).nMod, .ModPrinc, .Rgrec)
+                    ElseIf Not Info.DefEst Then
+                        TelG.Ris(c) = SovrapposizioneSRSS(.RMod, 0, 0, 0, 0, 0, TelG.Car(c).nMod, .ModPrinc)
+                    End If
+                End With
+                TelR.Ris(c) = ConvRis(TelR, TelG.Ris(c), False)
             End If
         Next
     End Sub
@@ -427,17 +435,28 @@ Module TelRet
     ''' <summary>
     ''' Spostamenti dei traversi (mm), spostamenti verticali (mm) e rotazioni (x1000) dei nodi,
     ''' squilibri; M e V agli estremi sinistro (S) e destro (D) delle travi (riga 0: fondazione), M al
-    ''' piede (P) e in testa (T), V e N dei pilastri.
+    ''' piede (P) e in testa (T), V e N dei pilastri. Trascurando la deformabilita' estensionale i
+    ''' nodi sono bloccati in verticale: con NPil ciascun pilastro porta (e N in RG diventa) la somma
+    ''' delle azioni sui vincoli verticali dei nodi che gli stanno sopra.
     ''' </summary>
-    Private Function ConvRis(ByRef TelR As TelaioRet, ByRef RG As RisultatiGen) As RisultatiRet
+    Private Function ConvRis(ByRef TelR As TelaioRet, ByRef RG As RisultatiGen, ByVal NPil As Boolean) As RisultatiRet
         Dim RR As RisultatiRet
-        Dim i, j, k, n, m, np, npi As Integer
+        Dim i, j, k, n, m, np, npi As Integer, S As Double
         np = TelR.Pilastri : npi = TelR.Piani
+        If Not Info.DefEst And NPil Then
+            For j = 1 To np
+                S = 0
+                For i = npi To 1 Step -1
+                    If NodoR(i, j) > 0 Then S = S + RG.SqF(NodoR(i, j), 2)
+                    If AstaP(i, j) > 0 Then RG.N1(AstaP(i, j)) = S : RG.N2(AstaP(i, j)) = S
+                Next
+            Next
+        End If
         ReDim RR.SpAs(NumTrav), RR.SpRe(NumTrav), RR.SqTrav(NumTrav)
         ReDim RR.SqF(npi, np + 1, 3), RR.vy(npi, np + 1), RR.rot(npi, np + 1)
         ReDim RR.MS(npi, np), RR.MD(npi, np), RR.VS(npi, np), RR.VD(npi, np)
         ReDim RR.MP(npi, np), RR.MT(npi, np), RR.VR(npi, np), RR.SN(npi, np)
-        For k = 1 To Math.Min(NumTrav, UBound(RG.SpAs))
+        For k = 1 To NumTrav
             RR.SpAs(k) = RG.SpAs(k) * 1000
             RR.SpRe(k) = RG.SpRe(k) * 1000
         Next
