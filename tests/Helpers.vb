@@ -1,6 +1,9 @@
 Imports System.IO
 Imports System.Windows.Forms
 
+' The tests share one display, the focus and the current folder: they run one at a time.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Module Helpers
 
     ''' <summary>A new empty folder under the system's temporary folder.</summary>
@@ -8,6 +11,48 @@ Public Module Helpers
         Dim c = Path.Combine(Path.GetTempPath(), "tests-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(c)
         Return c
+    End Function
+
+    ''' <summary>
+    ''' A record in the format of 002 and 003: two header lines, then time/acceleration pairs in 6-character
+    ''' fields, six pairs a line (n samples at 0.01 s of a decaying 2 Hz sine, peak about 1.8 m/s2).
+    ''' </summary>
+    Public Sub ScriviAccelerogramma(file As String, n As Integer)
+        Dim righe As New List(Of String) From {"ACCELEROGRAMMA DI PROVA", "seconda riga"}
+        Dim riga = ""
+        For i = 0 To n - 1
+            Dim t = i * 0.01
+            riga &= String.Format(Globalization.CultureInfo.InvariantCulture, "{0,6:0.00}{1,6:0.000}", t, 2 * Math.Sin(4 * Math.PI * t) * Math.Exp(-t))
+            If (i + 1) Mod 6 = 0 OrElse i = n - 1 Then righe.Add(riga) : riga = ""
+        Next
+        IO.File.WriteAllLines(file, righe)
+    End Sub
+
+    ''' <summary>Starts an exe of the build under Mono in the given folder (the tests run under Xvfb).</summary>
+    Public Function AvviaProgramma(exe As String, cartella As String, Optional argomenti As String = "") As Process
+        Dim info As New ProcessStartInfo("mono", """" & exe & """ " & argomenti) With {
+            .WorkingDirectory = cartella, .UseShellExecute = False}
+        Return Process.Start(info)
+    End Function
+
+    ''' <summary>Runs xdotool (keys and typing go to the focused window); returns what it prints.</summary>
+    Public Function XDoTool(argomenti As String) As String
+        Dim info As New ProcessStartInfo("xdotool", argomenti) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using p = Process.Start(info)
+            Dim uscita = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return uscita
+        End Using
+    End Function
+
+    ''' <summary>Waits until a visible window whose title fits the pattern is shown.</summary>
+    Public Sub AttendiFinestra(titolo As String)
+        XDoTool("search --sync --onlyvisible --name """ & titolo & """")
+    End Sub
+
+    ''' <summary>The path of an exe of the build, from the tests' own folder.</summary>
+    Public Function Eseguibile(parte As String, nome As String) As String
+        Return Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", parte, "src", "bin", "Debug", "net48", nome))
     End Function
 
     ''' <summary>

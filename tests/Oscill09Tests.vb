@@ -1,0 +1,68 @@
+Imports System.IO
+Imports Xunit
+
+''' <summary>002 and 003 end with End, so their jobs run as processes; xdotool answers 002's dialogs.</summary>
+Public Class Oscill09Tests
+
+    Private Shared ReadOnly Exe As String = Eseguibile("002_Oscill09", "Oscill09.exe")
+
+    <Fact>
+    Public Sub WritesTheElastoplasticSpectrumOfTheChosenRecord()
+        Dim cartella = CartellaTemporanea()
+        Dim rec = Path.Combine(cartella, "rec")
+        ScriviAccelerogramma(rec, 200)
+        Using p = AvviaProgramma(Exe, cartella)
+            AttendiFinestra("^Open$")
+            XDoTool("type --delay 10 """ & rec & """")
+            XDoTool("key Return")
+            AttendiFinestra("^Oscill09$")
+            XDoTool("key Return")
+            Assert.True(p.WaitForExit(240000))
+        End Using
+        Dim righe = File.ReadAllLines(rec & "_3.out")
+        Assert.Equal(2 + 105, righe.Length)
+        Dim t0 = righe(1).Split(","c)
+        Assert.Equal("0", t0(0))
+        Assert.InRange(CDbl(Val(t0(3))), 170, 185)
+        Assert.StartsWith("0.02,", righe(2))
+        Assert.StartsWith("3,", righe(106))
+    End Sub
+
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub CancellingOrAMissingFileEndsWithAMessageAndNoOutput(mancante As Boolean)
+        Dim cartella = CartellaTemporanea()
+        Dim link = Path.Combine(cartella, "manca")
+        Using p = AvviaProgramma(Exe, cartella)
+            AttendiFinestra("^Open$")
+            If mancante Then
+                ' A dangling link passes the dialog's own check and then fails to open.
+                Process.Start("ln", "-s " & Path.Combine(cartella, "nessuno") & " " & link).WaitForExit()
+                XDoTool("type --delay 10 """ & link & """")
+                XDoTool("key Return")
+            Else
+                XDoTool("key Escape")
+            End If
+            AttendiFinestra("^Oscill09$")
+            Assert.False(p.HasExited)
+            XDoTool("key Return")
+            Assert.True(p.WaitForExit(60000))
+        End Using
+        Assert.Empty(Directory.GetFiles(cartella, "*.out"))
+    End Sub
+
+    <Fact>
+    Public Sub Oscill03WritesTheSpectrumOfRecord03()
+        Dim cartella = CartellaTemporanea()
+        ScriviAccelerogramma(Path.Combine(cartella, "03"), 200)
+        Using p = AvviaProgramma(Eseguibile("003_Oscill03", "Oscill03.exe"), cartella)
+            Assert.True(p.WaitForExit(240000))
+        End Using
+        Dim righe = File.ReadAllLines(Path.Combine(cartella, "03.out"))
+        Assert.Equal(2 + 105, righe.Length)
+        Assert.StartsWith("0.02", righe(2).Trim())
+        Assert.StartsWith("3", righe(106).Trim())
+    End Sub
+
+End Class
