@@ -125,11 +125,12 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             If x1 <= x0 Then x1 = x0 + 1
             If y1 <= y0 Then y1 = y0 + 1
 
-            ' Plot rectangle: room on the left for the Y labels and title, below for the X labels and title.
+            ' Plot rectangle: room on the left for the Y labels and title, below for the X labels and title,
+            ' above and on the right for the end labels.
             Dim f As Font = Font, hf As Single = g.MeasureString("0", f).Height
             Dim tY As List(Of Double) = Tacche(ay, y0, y1)
             Dim wl As Single = tY.Select(Function(v) g.MeasureString(v.ToString(ay.LabelStyle.Format), f).Width).Max
-            Dim r As New RectangleF(hf + wl + 8, y + hf / 2, Width - hf - wl - 8 - 12, Height - y - hf / 2 - 2 * hf - 8)
+            Dim r As New RectangleF(hf + wl + 8, y + hf, Width - 3 * hf - wl - 8, Height - y - 3 * hf - 8)
             If r.Width <= 0 Or r.Height <= 0 Then Exit Sub
             Dim px = Function(v As Double) CSng(r.Left + (v - x0) / (x1 - x0) * r.Width)
             Dim py = Function(v As Double) CSng(r.Bottom - (v - y0) / (y1 - y0) * r.Height)
