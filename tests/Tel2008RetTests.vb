@@ -5,7 +5,6 @@ Imports Xunit
 Imports Tel2008
 
 ''' <summary>TELRET (006): lettura, telaio equivalente, calcolo, relazione, diagrammi e tabelle.</summary>
-<Collection("Tel2008")>
 Public Class Tel2008RetTests
 
     ' Due piani, due campate (pilastri 11, 12, 13); schema 1: carichi sulle travi e forze sui
