@@ -60,11 +60,9 @@ Module TelRet
 
         ' altezze degli interpiani dall'alto; 0 = ritti di altezza diversa, -1 (primo interpiano) =
         ' piano di posa non orizzontale
-        TelR.AltVar = False
         For i = npi To 1 Step -1
             Hs(i) = Val(PrelevaStringa(TxtInp, ER))
             EcoDati(TxtEco, "'--- altezza dell'interpiano " & i & ": " & Hs(i), ER)
-            If Hs(i) <= 0 Then TelR.AltVar = True
         Next
         For i = npi To 1 Step -1
             For j = 1 To np
