@@ -111,7 +111,7 @@ Sub InputIntestCar(ByRef tInp As Testo, ByRef tEco As Testo, ByRef Intest As Str
     End If
 End Sub
 Sub OutputIntestaz(ByRef Txt As Testo, ByVal Prog As String, ByVal FileInp As String, ByVal Intest As String)
-    AggiungiRiga(Txt, Prog & "  -  " & NomeProgramma & " versione " & VersioneProgramma)
+    AggiungiRiga(Txt, Prog)
     AggiungiRiga(Txt, "")
     AggiungiRiga(Txt, "file dati: " & FileInp)
     AggiungiRiga(Txt, "")

@@ -439,51 +439,42 @@ Module Solutore
 
     ''' <summary>
     ''' Inviluppo dei modi: radice della somma dei quadrati (Rgrec Nothing) o combinazione quadratica
-    ''' completa con i coefficienti Rgrec; ogni valore prende il segno del modo principale.
+    ''' completa con i coefficienti Rgrec; ogni valore prende il segno che ha nel modo principale.
     ''' </summary>
-    Private Function Combina(ByRef RMod() As RisultatiGen, ByVal nMod As Integer, ByVal ModPrinc As Integer, ByVal Rgrec(,) As Double, ByVal Campo As Func(Of RisultatiGen, Array), ByVal Dest As Array) As Array
-        Dim idx As Integer, i As Integer, j As Integer, S As Double, xi As Double, xj As Double
-        Dim a As Array = Campo(RMod(ModPrinc))
-        For idx = 0 To a.Length - 1
-            S = 0
-            For i = 1 To nMod
-                xi = Campo(RMod(i)).GetValue(Indici(a, idx))
-                If Rgrec Is Nothing Then
-                    S = S + xi ^ 2
-                Else
-                    For j = 1 To nMod
-                        xj = Campo(RMod(j)).GetValue(Indici(a, idx))
-                        S = S + Rgrec(i, j) * xi * xj
-                    Next j
-                End If
-            Next i
-            Dest.SetValue(Math.Sign(a.GetValue(Indici(a, idx))) * Math.Sqrt(Math.Max(S, 0)), Indici(a, idx))
-        Next idx
-        Return Dest
-    End Function
-
-    Private Function Indici(ByVal a As Array, ByVal idx As Integer) As Integer()
-        If a.Rank = 1 Then Return New Integer() {idx}
-        Return New Integer() {idx \ a.GetLength(1), idx Mod a.GetLength(1)}
-    End Function
-
     Private Function Sovrapposizione(ByRef RMod() As RisultatiGen, ByVal nMod As Integer, ByVal ModPrinc As Integer, ByVal Rgrec(,) As Double) As RisultatiGen
-        Dim S As RisultatiGen, P As RisultatiGen = RMod(ModPrinc)
-        S.R = Combina(RMod, nMod, ModPrinc, Rgrec, Function(x) x.R, P.R.Clone())
-        S.SpAs = Combina(RMod, nMod, ModPrinc, Rgrec, Function(x) x.SpAs, P.SpAs.Clone())
-        S.SpRe = Combina(RMod, nMod, ModPrinc, Rgrec, Function(x) x.SpRe, P.SpRe.Clone())
-        S.SqF = Combina(RMod, nMod, ModPrinc, Rgrec, Function(x) x.SqF, P.SqF.Clone())
-        S.Forza = Combina(RMod, nMod, ModPrinc, Rgrec, Function(x) x.Forza, P.Forza.Clone())
-        S.vx = Combina(RMod, nMod, ModPrinc, Rgrec, Function(x) x.vx, P.vx.Clone())
-        S.vy = Combina(RMod, nMod, ModPrinc, Rgrec, Function(x) x.vy, P.vy.Clone())
-        S.rot = Combina(RMod, nMod, ModPrinc, Rgrec, Function(x) x.rot, P.rot.Clone())
-        S.M1 = Combina(RMod, nMod, ModPrinc, Rgrec, Function(x) x.M1, P.M1.Clone())
-        S.M2 = Combina(RMod, nMod, ModPrinc, Rgrec, Function(x) x.M2, P.M2.Clone())
-        S.V1 = Combina(RMod, nMod, ModPrinc, Rgrec, Function(x) x.V1, P.V1.Clone())
-        S.V2 = Combina(RMod, nMod, ModPrinc, Rgrec, Function(x) x.V2, P.V2.Clone())
-        S.N1 = Combina(RMod, nMod, ModPrinc, Rgrec, Function(x) x.N1, P.N1.Clone())
-        S.N2 = Combina(RMod, nMod, ModPrinc, Rgrec, Function(x) x.N2, P.N2.Clone())
+        Dim S As RisultatiGen, D As Array, c As Integer, k As Integer, i As Integer, j As Integer
+        Dim ind() As Integer, Somma As Double, Segno As Double
+        ' dimensioni dei risultati dei singoli modi
+        With RMod(ModPrinc)
+            ReDim S.vx(UBound(.vx)), S.vy(UBound(.vx)), S.rot(UBound(.vx)), S.SqF(UBound(.vx), 3), _
+                  S.M1(UBound(.M1)), S.M2(UBound(.M1)), S.V1(UBound(.M1)), S.V2(UBound(.M1)), S.N1(UBound(.M1)), S.N2(UBound(.M1)), _
+                  S.Forza(UBound(.Forza)), S.SpAs(UBound(.SpAs)), S.SpRe(UBound(.SpAs)), S.R(UBound(.R))
+        End With
+        For c = 0 To 13
+            D = Campi(S)(c)
+            For k = 0 To D.Length - 1
+                ' indici del k-esimo elemento (SqF è l'unica matrice, con 4 colonne)
+                If D.Rank = 1 Then ind = New Integer() {k} Else ind = New Integer() {k \ 4, k Mod 4}
+                Somma = 0
+                For i = 1 To nMod
+                    If Rgrec Is Nothing Then
+                        Somma = Somma + Campi(RMod(i))(c).GetValue(ind) ^ 2
+                    Else
+                        For j = 1 To nMod
+                            Somma = Somma + Rgrec(i, j) * Campi(RMod(i))(c).GetValue(ind) * Campi(RMod(j))(c).GetValue(ind)
+                        Next j
+                    End If
+                Next i
+                Segno = Math.Sign(Campi(RMod(ModPrinc))(c).GetValue(ind))
+                If Segno = 0 Then Segno = 1
+                D.SetValue(Segno * Math.Sqrt(Math.Max(Somma, 0)), ind)
+            Next k
+        Next c
         Return S
+    End Function
+
+    Private Function Campi(ByRef R As RisultatiGen) As Array()
+        Return New Array() {R.R, R.SpAs, R.SpRe, R.SqF, R.Forza, R.vx, R.vy, R.rot, R.M1, R.M2, R.V1, R.V2, R.N1, R.N2}
     End Function
 
     Function SovrapposizioneSRSS(ByRef RMod() As RisultatiGen, ByVal IZ As Integer, ByVal JZ As Integer, ByVal NTr As Integer, ByVal NLat As Integer, ByVal NGdl As Integer, ByVal nMod As Integer, ByVal ModPrinc As Integer) As RisultatiGen
