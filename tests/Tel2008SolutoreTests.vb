@@ -146,11 +146,14 @@ Public Class Tel2008SolutoreTests
         Assert.Equal(0, t.Ris(1).SqF(2, 2), 6)
     End Sub
 
-    ''' <summary>Deformabilità a taglio (DefTag): la freccia cresce di PL/(G A/chi).</summary>
+    ''' <summary>Deformabilità a taglio (DefTag): la freccia cresce di PL/(G A/chi), G dal materiale o 0.45 E.</summary>
     <Fact>
     Public Sub DeformazioneATaglio()
         Dim t = Calcola(Testa & "2,1,0/1,1/0,0,111/3,0,000/" & Sez & "T,1,2,1/1,0/2,0,-10,0/", taglio:=True)
         Assert.Equal(-(10 * 27 / (3 * EI) + 10 * 3 / 1562500.0) * 1000, t.Ris(1).vy(2), 6)
+        ' prima della versione 4.1: nessun materiale, un solo E e G = 0.45 E
+        t = Calcola("TELGEN 4.0/Prova/2,1,0/1/0,0,111/3,0,000/SISINT/30000/R,0.3,0.5/T,1,2,1/1,0/2,0,-10,0/", taglio:=True)
+        Assert.Equal(-(10 * 27 / (3 * EI) + 10 * 3 / 1687500.0) * 1000, t.Ris(1).vy(2), 6)
     End Sub
 
     Const Mensola2Piani As String = Testa & "3,2,2/1,1/0,0,111/0,3,000/0,6,000/2,0/3,0/" & Sez &
