@@ -13,13 +13,14 @@ Public Class Tel2008SolutoreTests
     Const Testa As String = "TELGEN 5.1/Prova/"
     Const Sez As String = "SISINT/30000,0.2/R,0.3,0.5,1/"
 
-    ''' <summary>Scrive il file dati (una barra = a capo), lo legge come FormBase e risolve.</summary>
+    ''' <summary>Scrive il file dati (una barra = a capo).</summary>
     Private Shared Function Scrivi(testo As String) As String
         Dim f = Path.Combine(CartellaTemporanea(), "telaio.dat")
         File.WriteAllText(f, testo.Replace("/", vbCrLf))
         Return f
     End Function
 
+    ''' <summary>Legge il file come ApriFileDati (VerificaFileInput, LeggiDati, InterpretaDati).</summary>
     Private Shared Sub Leggi(testo As String, Optional taglio As Boolean = False, Optional cqc As Boolean = False)
         Dim noDati As Boolean
         ImpostazioniGenerali(Info)
@@ -62,11 +63,10 @@ Public Class Tel2008SolutoreTests
         Assert.Equal(t.Ris(2).M2(1), t.Ris(2).M1(2), 6)
     End Sub
 
-    ''' <summary>Mensola: freccia PL^3/3EI, M = -PL all'incastro, V = dM/dx, azioni sull'incastro.</summary>
+    ''' <summary>Mensola con carico uniforme: freccia qL^4/8EI, M = -qL^2/2 all'incastro, V = dM/dx, azioni sull'incastro.</summary>
     <Fact>
     Public Sub MensolaFrecciaMomentoETaglio()
         Dim t = Calcola(Testa & "2,1,0/1,1/0,0,111/3,0,000/" & Sez & "T,1,2,1/0,1/1,0,-10/")
-        ' il carico d'asta vale per metro di lunghezza: q = 10 verso il basso
         Assert.Equal(-10 * 3 ^ 4 / (8 * EI) * 1000, t.Ris(1).vy(2), 4)
         Assert.Equal(-10 * 3 ^ 2 / 2, t.Ris(1).M1(1), 6)
         Assert.Equal(0, t.Ris(1).M2(1), 6)
