@@ -277,7 +277,7 @@ Module Dominio
         Next
 
         'scrive Testo1
-        SalvaOutput(Testo1, FileDominio)
+        SalvaOutput(Testo1, Fout)
 
     End Sub
     ''' <summary>
