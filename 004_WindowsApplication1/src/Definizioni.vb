@@ -181,6 +181,24 @@ Module Definizioni
    Public smorzPerc As Single = 5
    Public smorzFisso As Boolean = True
 
+   ''' <summary>
+   ''' Righe di testo per i file di uscita. AggiungiRiga e SalvaOutput (006_Tel2008/src/Testo.vb)
+   ''' lavorano sul campo a; b è il nome con cui lo chiama questo programma.
+   ''' </summary>
+   Public Structure Testo
+      Public NumRighe As Integer
+      Public RigaCorr As Integer
+      Public a() As String
+      Public Property b As String()
+         Get
+            Return a
+         End Get
+         Set(ByVal Valore As String())
+            a = Valore
+         End Set
+      End Property
+   End Structure
+
    Public RappT As Double = 100
    ''' <summary>
    ''' Evaluates to 0.005; it is written as a ratio rather than a literal.

@@ -149,4 +149,37 @@ Module Funzioni
       End If
       InterpolaD = y1 + (y2 - y1) * (x0 - x1) / (x2 - x1)
    End Function
+
+   ''' <summary>
+   ''' Ogni gruppo di # e . in F è un campo riempito col valore successivo secondo NumFormat; il
+   ''' resto di F è copiato. I valori sono numeri, CStr di numeri (nella cultura corrente) o "".
+   ''' </summary>
+   Public Function FormatPlus(ByVal F As String, ByVal v1 As Object, ByVal v2 As Object, ByVal v3 As Object, ByVal v4 As Object, _
+                              ByVal v5 As Object, ByVal v6 As Object, ByVal v7 As Object, ByVal v8 As Object) As String
+      Dim V() As Object = {v1, v2, v3, v4, v5, v6, v7, v8}
+      Dim i As Integer = 1, j As Integer, k As Integer = 0
+      FormatPlus = ""
+      Do While i <= Len(F)
+         If InStr("#.", Mid(F, i, 1)) = 0 Then
+            FormatPlus = FormatPlus & Mid(F, i, 1)
+            i = i + 1
+         Else
+            j = i
+            Do While j <= Len(F) AndAlso InStr("#.", Mid(F, j, 1)) > 0
+               j = j + 1
+            Loop
+            If CStr(V(k)) = "" Then
+               FormatPlus = FormatPlus & Space(j - i)
+            Else
+               FormatPlus = FormatPlus & NumFormat(Mid(F, i, j - i), CDbl(V(k)))
+            End If
+            k = k + 1
+            i = j
+         End If
+      Loop
+   End Function
+
+   Public Function StringaLungFissa(ByVal S As String, ByVal n As Integer) As String
+      StringaLungFissa = Left(S & Space(n), n)
+   End Function
 End Module

@@ -352,7 +352,7 @@ Module Oscill
         AccaMax = MaxAbsD(Accel.nCop, Accel.y)
 
 
-        DefinisciT(SpettroRisp.nT, SpettroRisp.T)
+        SpettroRisp.nT = Periodi.nT : SpettroRisp.T = Periodi.T
 
         iT = SpettroRisp.nT
 
@@ -434,7 +434,7 @@ Module Oscill
         ReDim SpoAss(0), VelAss(0), u12(0), u22(0), fs2(0)
 
 
-        DefinisciT(SpettroRisp.nT, SpettroRisp.T)
+        SpettroRisp.nT = Periodi.nT : SpettroRisp.T = Periodi.T
 
         iT = SpettroRisp.nT
 
@@ -1200,7 +1200,7 @@ Module Oscill
 
                 If j = 0 Then
 
-                    sa = sa & "      " & StringaLungFissa(RispOsc(i).Commento, 30)
+                    sa = sa & "      " & StringaLungFissa(RispMax(i).Commento, 30)
 
                     If RispMax(1).ChiVaria = 3 Then
 
@@ -1239,7 +1239,7 @@ Module Oscill
 
                         riga = riga & FormatPlus(" ####.###### ####.###### ####.###### ####.###### ####.######", RispStat.SpoMu(j), RispStat.SpoSigma(j), RispStat.Spo16(j), RispStat.Spo50(j), RispStat.Spo84(j), "", "", "")
                         riga = riga & FormatPlus(" ####.###### ####.###### ####.###### ####.###### ####.######", RispStat.VelMu(j), RispStat.VelSigma(j), RispStat.Vel16(j), RispStat.Vel50(j), RispStat.Vel84(j), "", "", "")
-                        riga = riga & FormatPlus(" ####.###### ####.###### ####.###### ####.###### ####.######", RispStat.AccMu(j), RispStat.AccSigma(j), RispStat.Acc16(j), RispStat.Acc50(j), RispStat.Acc84(j), "", "", "")
+                        riga = riga & FormatPlus(" ####.###### ####.###### ####.###### ####.###### ####.######", RispStat.AccMu(j) / 9.81, RispStat.AccSigma(j) / 9.81, RispStat.Acc16(j) / 9.81, RispStat.Acc50(j) / 9.81, RispStat.Acc84(j) / 9.81, "", "", "")
                         riga = riga & FormatPlus(" ####.###### ####.###### ####.###### ####.###### ####.######", RispStat.dRqMu(j), RispStat.dRqSigma(j), RispStat.dRq16(j), RispStat.dRq50(j), RispStat.dRq84(j), "", "", "")
 
                     End If
@@ -1297,9 +1297,9 @@ Module Oscill
 
                         If nAcc > 1 Then
 
-                            ss = ss & "   spo[m]-mu       sigma   fratt 16%   fratt 50%   fratt90%"
-                            ss = ss & " vel[m/s]-mu       sigma   fratt 16%   fratt 50%   fratt90%"
-                            ss = ss & "  accA[g]-mu       sigma   fratt 16%   fratt 50%   fratt90%"
+                            ss = ss & "   spo[m]-mu       sigma   fratt 16%   fratt 50%   fratt84%"
+                            ss = ss & " vel[m/s]-mu       sigma   fratt 16%   fratt 50%   fratt84%"
+                            ss = ss & "  accA[g]-mu       sigma   fratt 16%   fratt 50%   fratt84%"
 
                         End If
 

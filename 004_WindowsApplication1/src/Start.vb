@@ -1548,8 +1548,8 @@ Sub MostraStoCalcolando()
 End Sub
 
 ''' <summary>
-''' Returns the text before the last backslash: "D:\rec\a.txt" gives "D:\rec", and a name without a
-''' backslash gives an empty string.
+''' Returns the text before the last backslash or slash: "D:\rec\a.txt" gives "D:\rec", and a name without a
+''' separator gives an empty string.
 ''' </summary>
 Function PercorsoFile(ByVal NF As String) As String
 
@@ -1559,7 +1559,7 @@ Function PercorsoFile(ByVal NF As String) As String
     Dim SegnoBslash As Short, Lunghezza As Short
     RevNF = RevStringa(NF)
     Lunghezza = Len(NF)
-    Percot = "" : SegnoBslash = InStr(RevNF, "\")
+    Percot = "" : SegnoBslash = InStr(Replace(RevNF, "/", "\"), "\")
     If SegnoBslash > 0 Then
         Percot = Strings.Left(NF, Lunghezza - SegnoBslash)
     End If
