@@ -274,7 +274,7 @@ Public Class Oscill22Tests
         F.SpettroElMnu.PerformClick()
         Assert.True(Definizioni.SpettroRisp(1).Acc(2) < acc5 * 0.95)
         Dim righe = Salva(F.SalvaSpettroMnu)
-        Assert.Contains("fratt 16%   fratt 50%   fratt84%", righe(8))
+        Assert.Equal(3, Split(righe(8), "fratt 50%   fratt84%").Length - 1)   ' spostamento, velocità, accelerazione
         Assert.Equal(9 + 5, righe.Length)
     End Sub
 
