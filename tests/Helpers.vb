@@ -39,13 +39,22 @@ Public Module Helpers
     Public Function XDoTool(argomenti As String) As String
         Dim info As New ProcessStartInfo("xdotool", argomenti) With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using p = Process.Start(info)
-            Dim uscita = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return uscita
+            Dim uscita = p.StandardOutput.ReadToEndAsync()
+            If Not p.WaitForExit(60000) Then
+                p.Kill()
+                Throw New TimeoutException("xdotool " & argomenti)
+            End If
+            Return uscita.Result
         End Using
     End Function
 
-    ''' <summary>Waits until a visible window whose title fits the pattern is shown.</summary>
+    ''' <summary>Ends a program started by a test if it still runs (after a failed test), so that it takes no focus.</summary>
+    Public Sub Chiudi(p As Process)
+        If Not p.HasExited Then p.Kill()
+        p.Dispose()
+    End Sub
+
+    ''' <summary>Waits (a minute at most) until a visible window whose title fits the pattern is shown.</summary>
     Public Sub AttendiFinestra(titolo As String)
         XDoTool("search --sync --onlyvisible --name """ & titolo & """")
     End Sub

@@ -11,14 +11,17 @@ Public Class Oscill09Tests
         Dim cartella = CartellaTemporanea()
         Dim rec = Path.Combine(cartella, "rec")
         ScriviAccelerogramma(rec, 200)
-        Using p = AvviaProgramma(Exe, cartella)
+        Dim p = AvviaProgramma(Exe, cartella)
+        Try
             AttendiFinestra("^Open$")
             XDoTool("type --delay 10 """ & rec & """")
             XDoTool("key Return")
             AttendiFinestra("^Oscill09$")
             XDoTool("key Return")
             Assert.True(p.WaitForExit(240000))
-        End Using
+        Finally
+            Chiudi(p)
+        End Try
         Dim righe = File.ReadAllLines(rec & "_3.out")
         Assert.Equal(2 + 105, righe.Length)
         Dim t0 = righe(1).Split(","c)
@@ -34,7 +37,8 @@ Public Class Oscill09Tests
     Public Sub CancellingOrAMissingFileEndsWithAMessageAndNoOutput(mancante As Boolean)
         Dim cartella = CartellaTemporanea()
         Dim link = Path.Combine(cartella, "manca")
-        Using p = AvviaProgramma(Exe, cartella)
+        Dim p = AvviaProgramma(Exe, cartella)
+        Try
             AttendiFinestra("^Open$")
             If mancante Then
                 ' A dangling link passes the dialog's own check and then fails to open.
@@ -48,7 +52,9 @@ Public Class Oscill09Tests
             Assert.False(p.HasExited)
             XDoTool("key Return")
             Assert.True(p.WaitForExit(60000))
-        End Using
+        Finally
+            Chiudi(p)
+        End Try
         Assert.Empty(Directory.GetFiles(cartella, "*.out"))
     End Sub
 
@@ -56,9 +62,12 @@ Public Class Oscill09Tests
     Public Sub Oscill03WritesTheSpectrumOfRecord03()
         Dim cartella = CartellaTemporanea()
         ScriviAccelerogramma(Path.Combine(cartella, "03"), 200)
-        Using p = AvviaProgramma(Eseguibile("003_Oscill03", "Oscill03.exe"), cartella)
+        Dim p = AvviaProgramma(Eseguibile("003_Oscill03", "Oscill03.exe"), cartella)
+        Try
             Assert.True(p.WaitForExit(240000))
-        End Using
+        Finally
+            Chiudi(p)
+        End Try
         Dim righe = File.ReadAllLines(Path.Combine(cartella, "03.out"))
         Assert.Equal(2 + 105, righe.Length)
         Assert.StartsWith("0.02", righe(2).Trim())

@@ -269,16 +269,22 @@ M=1
 
     <Fact>
     Public Sub EsciChiudeIlProgramma()
-        Using p = AvviaProgramma(Eseguibile("006_Tel2008", "Tel2008.exe"), CartellaTemporanea())
+        Dim p = AvviaProgramma(Eseguibile("006_Tel2008", "Tel2008.exe"), CartellaTemporanea())
+        Try
             AttendiFinestra("^Tel2008")
-            Threading.Thread.Sleep(500)
-            ' menu File, poi la sesta voce (Esci)
-            XDoTool("search --onlyvisible --name ^Tel2008 mousemove --window %1 15 10 click 1")
-            Threading.Thread.Sleep(500)
-            XDoTool("search --onlyvisible --name ^Tel2008 mousemove --window %1 40 145 click 1")
-            Assert.True(p.WaitForExit(30000))
+            ' menu File, poi la sesta voce (Esci); di nuovo se la finestra non era ancora pronta
+            For tentativo = 1 To 5
+                Threading.Thread.Sleep(1000)
+                XDoTool("search --onlyvisible --name ^Tel2008 mousemove --window %1 15 10 click 1")
+                Threading.Thread.Sleep(500)
+                XDoTool("search --onlyvisible --name ^Tel2008 mousemove --window %1 40 145 click 1")
+                If p.WaitForExit(5000) Then Exit For
+            Next
+            Assert.True(p.HasExited)
             Assert.Equal(0, p.ExitCode)
-        End Using
+        Finally
+            Chiudi(p)
+        End Try
     End Sub
 
 End Class
