@@ -28,10 +28,12 @@ Public Module Helpers
         IO.File.WriteAllLines(file, righe)
     End Sub
 
-    ''' <summary>Starts an exe of the build under Mono in the given folder (the tests run under Xvfb).</summary>
+    ''' <summary>Starts an exe of the build under Mono in the given folder, which is also its HOME (the tests run under Xvfb).</summary>
     Public Function AvviaProgramma(exe As String, cartella As String, Optional argomenti As String = "") As Process
         Dim info As New ProcessStartInfo("mono", """" & exe & """ " & argomenti) With {
             .WorkingDirectory = cartella, .UseShellExecute = False}
+        ' Its own HOME: Mono's file dialogs then start with no history of earlier names to complete from.
+        info.EnvironmentVariables("HOME") = cartella
         Return Process.Start(info)
     End Function
 
