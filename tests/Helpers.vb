@@ -3,6 +3,15 @@ Imports System.Windows.Forms
 
 ' The tests share one display, the focus and the current folder: they run one at a time.
 <Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+<Assembly: Xunit.TestCollectionOrderer("Tests.ProcessiPrima", "Tests")>
+
+''' <summary>Runs the collection "Processi" (exes driven by xdotool) first, before any test has opened windows here.</summary>
+Public Class ProcessiPrima
+    Implements Xunit.ITestCollectionOrderer
+    Public Function OrderTestCollections(collezioni As IEnumerable(Of Xunit.Abstractions.ITestCollection)) As IEnumerable(Of Xunit.Abstractions.ITestCollection) Implements Xunit.ITestCollectionOrderer.OrderTestCollections
+        Return collezioni.OrderBy(Function(c) If(c.DisplayName = "Processi", 0, 1)).ThenBy(Function(c) c.DisplayName)
+    End Function
+End Class
 
 Public Module Helpers
 
@@ -32,6 +41,10 @@ Public Module Helpers
     Public Function AvviaProgramma(exe As String, cartella As String, Optional argomenti As String = "") As Process
         Dim info As New ProcessStartInfo("mono", """" & exe & """ " & argomenti) With {
             .WorkingDirectory = cartella, .UseShellExecute = False}
+        ' Windows that earlier tests left open in this process would take the focus and the searches by title.
+        For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Dispose()
+        Next
         ' Its own HOME: Mono's file dialogs then start with no history of earlier names to complete from.
         info.EnvironmentVariables("HOME") = cartella
         Return Process.Start(info)
@@ -56,9 +69,9 @@ Public Module Helpers
         p.Dispose()
     End Sub
 
-    ''' <summary>Waits (a minute at most) until a visible window whose title fits the pattern is shown.</summary>
+    ''' <summary>Waits (a minute at most) until a visible window whose title fits the pattern is shown, and gives it the focus.</summary>
     Public Sub AttendiFinestra(titolo As String)
-        XDoTool("search --sync --onlyvisible --name """ & titolo & """")
+        XDoTool("search --sync --onlyvisible --name """ & titolo & """ windowfocus --sync %1")
     End Sub
 
     ''' <summary>The path of an exe of the build, from the tests' own folder.</summary>

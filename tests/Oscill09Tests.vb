@@ -2,6 +2,7 @@ Imports System.IO
 Imports Xunit
 
 ''' <summary>002 and 003 end with End, so their jobs run as processes; xdotool answers 002's dialogs.</summary>
+<Collection("Processi")>
 Public Class Oscill09Tests
 
     Private Shared ReadOnly Exe As String = Eseguibile("002_Oscill09", "Oscill09.exe")

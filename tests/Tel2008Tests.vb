@@ -267,6 +267,12 @@ M=1
         End Try
     End Sub
 
+End Class
+
+''' <summary>Esci ends the process (End): the exe runs as a process, clicked with xdotool.</summary>
+<Collection("Processi")>
+Public Class Tel2008ProcessiTests
+
     <Fact>
     Public Sub EsciChiudeIlProgramma()
         Dim p = AvviaProgramma(Eseguibile("006_Tel2008", "Tel2008.exe"), CartellaTemporanea())
