@@ -51,8 +51,12 @@ Public Class Oscill09Tests
             End If
             AttendiFinestra("^Oscill09$")
             Assert.False(p.HasExited)
-            XDoTool("key Return")
-            Assert.True(p.WaitForExit(60000))
+            ' The message box may not take a key at once: Return again until the program ends.
+            For tentativo = 1 To 5
+                XDoTool("key Return")
+                If p.WaitForExit(10000) Then Exit For
+            Next
+            Assert.True(p.HasExited)
         Finally
             Chiudi(p)
         End Try
