@@ -32,6 +32,10 @@ M=1
 7,0.25,2.5,0.3,3.9,C,T1
 "
 
+    ' Mensola di due piani: 2 t a meta' altezza, 50 t in cima; il modo 2 ha l'1.8 % della massa.
+    Private Const Spettro As String = "7,0.25,2.5,0.3,3.9,C,T1/"
+    Private Const MensolaRet As String = "TELRET 5.1/Mensola/1,2/1,1/0/1/3,3/30000,0.2/R,0.3,0.3,1/1/1/0,0,0,M=2/50/2/" & Spettro
+
     Private Function Scrivi(testo As String) As String
         Dim fi = Path.Combine(CartellaTemporanea(), "telaio.inp")
         File.WriteAllText(fi, testo)
@@ -45,6 +49,14 @@ M=1
         Dim f = Tel2008.My.MyProject.Forms.FormBase
         If f.Visible Then f.ApriFileDati(Nothing) Else f.Show()
         Return f
+    End Function
+
+    ' una finestra nuova (barra = a capo), come all'avvio con il file dati: quella comune resta com'era
+    Private Function Nuova(testo As String) As FormBase
+        ImpostazioniGenerali(Info)
+        Info.FI = Scrivi(testo.Replace("/", vbLf))
+        Nuova = New FormBase
+        Nuova.Show()
     End Function
 
     ' risponde alla finestra di scelta del file di Mono
@@ -265,6 +277,35 @@ M=1
             riga.SetValue(app, New ObjectModel.ReadOnlyCollection(Of String)({}))
             File.Delete(Ini)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub TabellePerExcelConUnoSchemaVuoto()
+        ' l'ultimo schema, senza carichi ne' analisi modale, e' saltato come nella relazione
+        For Each testo In {Portale & "0,0", MensolaRet & "0,0,0,0"}
+            Dim f = Nuova(testo)
+            f.MnuEseguiCalcolo.PerformClick()
+            f.MnuSalvaExcel.PerformClick()
+            Assert.Equal(1 + TelG.Traversi * (TelG.nCar - 1), File.ReadAllLines(Path.ChangeExtension(Info.FI, "SPO")).Length)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub UnaIntestazioneCheIniziaPerMNonEAnalisiModale()
+        Using New Risponditore()
+            Nuova(Portale.Replace("M=1", "Mensola verticale" & vbLf & "m = 1"))
+        End Using
+        Assert.Equal("Mensola verticale", TelG.IntestCar(2))
+        Assert.Equal(1, TelG.Car(2).nMod)
+    End Sub
+
+    <Fact>
+    Public Sub UnModoAl2PerCentoNonEStampatoConOutMod5PerCento()
+        For Each testo In {"TELGEN 5.1/Mensola/3,2,2/1,1/0,0,111/0,3,000/0,6,000/2,0/3,0/30000,0.2/R,0.3,0.3,1/T,1,2,1/T,2,3,1/M=2/0,0/2/50/" & Spettro, MensolaRet}
+            Nuova(testo).MnuEseguiCalcolo.PerformClick()
+            Assert.Equal(1.8, TelG.FMod(1).MasMod(2), 1)
+            Assert.Single(TxtOut.a, Function(r) r Like "*non stampati")
+        Next
     End Sub
 
 End Class

@@ -103,7 +103,7 @@ End Sub
 Sub InputIntestCar(ByRef tInp As Testo, ByRef tEco As Testo, ByRef Intest As String, ByRef ER As Integer)
     'routine di INPUT FACOLTATIVO DELL'INTESTAZIONE DEL CASO DI CARICO
     Intest = PrelevaStringa(tInp, ER)
-    If IsNumeric(Intest) Or Left(UCase(Intest), 1) = "M" Then
+    If IsNumeric(Intest) Or Replace(UCase(Intest), " ", "") Like "M=*" Then
         DecrementaRiga(tInp, 1, ER)
         Intest = ""
     Else
@@ -153,6 +153,7 @@ Sub OutputExcel_Aste(ByRef Txt As Testo, ByVal First As Boolean, ByVal z As Inte
     Dim c As Integer, j As Integer
     If First Then AggiungiRiga(Txt, "telaio" & vbTab & "carico" & vbTab & "asta" & vbTab & "nodo1" & vbTab & "nodo2" & vbTab & "tipo" & vbTab & "sezione" & vbTab & "M1" & vbTab & "M2" & vbTab & "V1" & vbTab & "V2" & vbTab & "N1" & vbTab & "N2")
     For c = 1 To Tel.nCar
+        If Not (Tel.Car(c).QN > 0 Or Tel.Car(c).QA > 0 Or Tel.Car(c).MoAn) Then Continue For
         With Tel.Ris(c)
             For j = 1 To Tel.Aste
                 AggiungiRiga(Txt, z & vbTab & c & vbTab & j & vbTab & Tel.Estr(j, 1) & vbTab & Tel.Estr(j, 2) & vbTab & Tel.TipoAsta(j) & vbTab & Sez.Sigla(Tel.NT(j)) _
@@ -166,6 +167,7 @@ Sub OutputExcel_SpoNod(ByRef Txt As Testo, ByVal First As Boolean, ByVal z As In
     Dim c As Integer, i As Integer
     If First Then AggiungiRiga(Txt, "telaio" & vbTab & "carico" & vbTab & "nodo" & vbTab & "x" & vbTab & "y" & vbTab & "vx" & vbTab & "vy" & vbTab & "rotaz.x1000")
     For c = 1 To Tel.nCar
+        If Not (Tel.Car(c).QN > 0 Or Tel.Car(c).QA > 0 Or Tel.Car(c).MoAn) Then Continue For
         With Tel.Ris(c)
             For i = 1 To Tel.Nodi
                 AggiungiRiga(Txt, z & vbTab & c & vbTab & i & vbTab & Str(Tel.X(i)) & vbTab & Str(Tel.Y(i)) & vbTab & Str(.vx(i)) & vbTab & Str(.vy(i)) & vbTab & Str(.rot(i)))
@@ -178,6 +180,7 @@ Sub OutputExcel_SpoTrav(ByRef Txt As Testo, ByVal First As Boolean, ByVal z As I
     Dim c As Integer, k As Integer
     If First Then AggiungiRiga(Txt, "telaio" & vbTab & "carico" & vbTab & "traverso" & vbTab & "assoluto" & vbTab & "relativo")
     For c = 1 To Tel.nCar
+        If Not (Tel.Car(c).QN > 0 Or Tel.Car(c).QA > 0 Or Tel.Car(c).MoAn) Then Continue For
         With Tel.Ris(c)
             For k = 1 To Tel.Ntr
                 AggiungiRiga(Txt, z & vbTab & c & vbTab & k & vbTab & Str(.SpAs(k) * 1000) & vbTab & Str(.SpRe(k) * 1000))

@@ -560,7 +560,7 @@ Module TelGen
                             ' Modes whose modal mass is below Info.OutMod are not printed in
                             ' detail. They still count in the combined envelope printed after the
                             ' loop.
-                            If ModalGen.MasMod(j) >= Info.OutMod Then
+                            If ModalGen.MasMod(j) >= Info.OutMod * 100 Then
                                 SpostamentiNodiGen(nnod, TelG.N, RModale.R, RModale.vx, RModale.vy, RModale.rot)
                                 OutputRisGen(TxtOut, Info.SistInt, nnod, nast, ntrav, TelG.Nlat, _
                                     TelG.V, TelG.KV, TelG.NI, TelG.N, _

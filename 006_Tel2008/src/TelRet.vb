@@ -520,7 +520,7 @@ Module TelRet
                         With TelG.FMod(c)
                             OutputModi(TxtOut, Info.SistInt, NumTrav, m, .EigVal, .EigVet, .T, .Beta, .Part, .MasMod, .FX)
                             ' come in TELGEN: i modi con massa modale minore di OutMod non sono stampati
-                            If .MasMod(m) >= Info.OutMod Then
+                            If .MasMod(m) >= Info.OutMod * 100 Then
                                 StampaRisRet(TxtOut, TelR, TelG, .RMod(m), TelR.FMod(c).Rmod(m), True)
                             Else
                                 AggiungiRiga(TxtOut, "")
