@@ -345,6 +345,60 @@ G, 0, 0, 0, nulla, 1
     End Sub
 
     <Fact>
+    Public Sub SenzaDefEstLaTraveSuUnPilastroMancanteEUnaMensola()
+        ' trave di 6 m sul pilastro 2 mancante: all'incastro M = -q L^2 / 2
+        Assert.False(Leggi("TELRET 5.1
+Mensola
+2, 1
+1, 1
+0
+1, 2
+3
+6
+30000, 0.2
+R, 0.3, 0.5, 1
+1
+1, 0
+1, 0, 0, 0
+-15
+", False))
+        Calcola()
+        Assert.Equal(-15 * 6 ^ 2 / 2, TelR.Ris(1).MS(1, 1), 6)
+    End Sub
+
+    <Fact>
+    Public Sub SenzaDefEstLaTraveDiFondazioneCedeSottoIPilastri()
+        ' fondazione rigida di 7 m (sbalzi di 1 m), K B = 50000 kN/m2, W = 100 kN: cedimento W / (K B L),
+        ' all'attacco dello sbalzo M = p a^2 / 2 con p = W / L
+        Assert.False(Leggi("TELRET 5.1
+Fondazione
+2, 1
+1, 2
+1
+1, 2
+3
+1
+5
+1
+30000, 0.2
+R, 0.3, 0.5, 1
+G, 100, 100, 1000, rigida, 1
+1
+1, 1
+2, 1, 50
+2, 1, 50
+2, 1, 50
+1, 0, 0, 0
+-20
+0, 0, 0
+", False))
+        Calcola()
+        Assert.Equal(-100 / (50000 * 7) * 1000, TelR.Ris(1).vy(0, 1), 4)
+        Assert.Equal(100 / 7 / 2, TelR.Ris(1).MD(0, 0), 4)
+        Assert.Equal(-50, TelR.Ris(1).SN(1, 1), 6)
+    End Sub
+
+    <Fact>
     Public Sub ErroriNeiDati()
         Using r As New Risponditore()
             ' tipo di sezione oltre il numero delle sezioni

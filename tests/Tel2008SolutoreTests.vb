@@ -193,11 +193,15 @@ Public Class Tel2008SolutoreTests
         Assert.Equal(Math.Sign(fm.RMod(fm.ModPrinc).vx(3)) * atteso, t.Ris(1).vx(3), 6)
     End Sub
 
-    ''' <summary>Struttura labile: messaggio e calcolo interrotto.</summary>
-    <Fact>
-    Public Sub StrutturaLabileInterrompeIlCalcolo()
+    ''' <summary>Struttura labile, anche con un traverso (portale su cerniere, trave a pendolo): messaggio e calcolo interrotto.</summary>
+    <Theory>
+    <InlineData("2,1,0/1,1/0,0,100/3,0,000/" & Sez & "T,1,2,1/1,0/2,0,-10,0/")>
+    <InlineData("4,3,1/1,1/0,0,110/0,3.5,000/6,3.5,000/6,0,110/2,3,0/" & Sez & "T,1,2,1/P,2,3,1/T,4,3,1/1,0/2,50,0,0/")>
+    Public Sub StrutturaLabileInterrompeIlCalcolo(telaio As String)
         Dim er As Boolean
-        Leggi(Testa & "2,1,0/1,1/0,0,100/3,0,000/" & Sez & "T,1,2,1/1,0/2,0,-10,0/")
+        Leggi(Testa & telaio)
+        ' sotto il messaggio le finestre lasciate dagli altri test ridisegnerebbero i diagrammi di un altro telaio
+        For Each f In Application.OpenForms.Cast(Of Form)().ToList() : f.Dispose() : Next
         Using r As New Risponditore()
             EseguiCalcoloGen(TelG, er)
             Assert.True(er)

@@ -274,12 +274,13 @@ Module Solutore
     ''' </summary>
     Sub Triangolarizza(ByVal RigSol As Integer, ByVal mss As Integer, ByRef KTT(,) As Double, ByRef KTA(,) As Double, ByRef KAA(,) As Double, ByRef Klat(,) As Double, ByRef Err As Integer)
         Dim nA As Integer, i As Integer, j As Integer, k As Integer
-        Dim y() As Double
+        Dim y() As Double, D(RigSol) As Double
         nA = UBound(KAA, 1)
         Err = 0
         FattBanda(KAA, nA, mss, Err)
         If Err = 0 Then
             For i = 1 To RigSol
+                D(i) = KTT(i, i)
                 ReDim y(nA)
                 For k = 1 To nA : y(k) = KTA(i, k) : Next k
                 RisBanda(KAA, nA, mss, y, 0)
@@ -298,18 +299,18 @@ Module Solutore
                     KTT(i, j) = 0
                 Next j
             Next i
-            FattBanda(KTT, RigSol, RigSol, Err)
+            FattBanda(KTT, RigSol, RigSol, Err, D)
         End If
         If Err > 0 Then
             MsgBox("Esecuzione interrotta: la struttura è labile (matrice di rigidezza singolare)", vbExclamation, "Errore durante l'esecuzione del calcolo")
         End If
     End Sub
 
-    Private Sub FattBanda(ByRef K(,) As Double, ByVal n As Integer, ByVal mb As Integer, ByRef Err As Integer)
-        Dim i As Integer, j As Integer, l As Integer, c As Double, D0(n) As Double
-        For i = 1 To n : D0(i) = K(i, 1) : Next i
+    Private Sub FattBanda(ByRef K(,) As Double, ByVal n As Integer, ByVal mb As Integer, ByRef Err As Integer, Optional ByVal D0() As Double = Nothing)
+        Dim i As Integer, j As Integer, l As Integer, c As Double
+        If D0 Is Nothing Then ReDim D0(n) : For i = 1 To n : D0(i) = K(i, 1) : Next i
         For i = 1 To n
-            ' pivot nullo o negativo (rispetto al termine iniziale): matrice singolare
+            ' pivot nullo o negativo rispetto al termine iniziale (per Klat quello di KTT): matrice singolare
             If K(i, 1) <= Math.Abs(D0(i)) * 0.000000001 Then
                 K(i, 1) = 0 : Err = 1 : Exit Sub
             End If

@@ -270,7 +270,7 @@ Module TelRet
     ''' pilastri dal basso verso l'alto, trave di fondazione alla Winkler (W), tratti rigidi (TR, WR).
     ''' I piedi sono incastrati (111) o, con la trave di fondazione, bloccati in orizzontale (100); i
     ''' nodi in elevazione sono liberi (000) o, trascurando la deformabilita' estensionale dei
-    ''' pilastri, bloccati in verticale (010).
+    ''' pilastri, bloccati in verticale (010) sopra i pilastri che poggiano su piedi incastrati.
     ''' </summary>
     Private Sub CostruisciTelG(ByRef TelR As TelaioRet)
         Dim i, j, k, n, np, npi As Integer
@@ -298,7 +298,7 @@ Module TelRet
                         TelG.V(n) = "100"
                     ElseIf i = 0 Then
                         TelG.V(n) = "111"
-                    ElseIf Info.DefEst Then
+                    ElseIf Info.DefEst Or TelR.Wnkl Or TelR.NR(i, j) = 0 Then
                         TelG.V(n) = "000"
                     Else
                         TelG.V(n) = "010"
@@ -434,14 +434,14 @@ Module TelRet
     ''' Spostamenti dei traversi (mm), spostamenti verticali (mm) e rotazioni (x1000) dei nodi,
     ''' squilibri; M e V agli estremi sinistro (S) e destro (D) delle travi (riga 0: fondazione), M al
     ''' piede (P) e in testa (T), V e N dei pilastri. Trascurando la deformabilita' estensionale i
-    ''' nodi sono bloccati in verticale: con NPil ciascun pilastro porta (e N in RG diventa) la somma
-    ''' delle azioni sui vincoli verticali dei nodi che gli stanno sopra.
+    ''' nodi sui pilastri a piedi incastrati sono bloccati in verticale: con NPil ciascun pilastro
+    ''' porta (e N in RG diventa) la somma delle azioni sui vincoli verticali dei nodi sopra di esso.
     ''' </summary>
     Private Function ConvRis(ByRef TelR As TelaioRet, ByRef RG As RisultatiGen, ByVal NPil As Boolean) As RisultatiRet
         Dim RR As RisultatiRet
         Dim i, j, k, n, m, np, npi As Integer, S As Double
         np = TelR.Pilastri : npi = TelR.Piani
-        If Not Info.DefEst And NPil Then
+        If Not (Info.DefEst Or TelR.Wnkl) And NPil Then
             For j = 1 To np
                 S = 0
                 For i = npi To 1 Step -1
