@@ -95,11 +95,31 @@ Public Class Oscill22Tests
         Apri(F.CartellaAccMnu, Scegli(primo), Premi("Ok"))
     End Sub
 
-    ' Un solo disegno, senza DoEvents: per la risposta massima di un accelerogramma il disegno cambia
-    ' OutLbl, che si ridimensiona e chiede un nuovo disegno del diagramma, e così via.
+    ' Un disegno del diagramma, subito.
     Private Sub Disegna()
         F.DiagrammaChr.Refresh()
     End Sub
+
+    ''' <summary>
+    ''' Lascia girare i messaggi della finestra per mezzo secondo; dà quante volte il diagramma si è disegnato.
+    ''' Un diagramma che non smette di disegnarsi (DoEvents non tornerebbe) è nascosto al centesimo disegno, poi
+    ''' mostrato di nuovo.
+    ''' </summary>
+    Private Function Attendi() As Integer
+        Dim n = 0
+        Dim conta As PaintEventHandler = Sub()
+                                             n += 1
+                                             If n = 100 Then F.DiagrammaChr.Hide()
+                                         End Sub
+        AddHandler F.DiagrammaChr.Paint, conta
+        For k = 1 To 25
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Next
+        RemoveHandler F.DiagrammaChr.Paint, conta
+        F.DiagrammaChr.Show()
+        Return n
+    End Function
 
     Private Function Salva(voce As ToolStripMenuItem) As String()
         Dim file = Path.Combine(Cartella, voce.Name & ".out")
@@ -155,6 +175,16 @@ Public Class Oscill22Tests
         Disegna()
         Assert.Equal("Acc  2", F.AccLbl.Text)
         Assert.False(F.IncrBtn.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub ChartShowsTheNextRecordAfterPlus()
+        LeggiCartella(2)
+        F.RispostaLMnu.PerformClick()
+        Attendi()
+        F.IncrBtn.PerformClick()
+        Attendi()
+        Assert.Equal(Definizioni.Accel(2).Commento, F.DiagrammaChr.Titles("Titolo").Text)
     End Sub
 
     <Fact>
@@ -229,6 +259,14 @@ Public Class Oscill22Tests
         Dim righe = Salva(F.SalvaRispMaxMnu)
         Assert.Contains("Risposta massima al crescere di q", righe(1))
         Assert.Contains("REC-1", righe(10))
+    End Sub
+
+    <Fact>
+    Public Sub PeakViewOfOneRecordSettles()
+        LeggiCartella(1)
+        Apri(F.RispostaMax_agMnu, Compila("resBtn1", "", "fyTxt", "200"))
+        Attendi()
+        Assert.Equal(0, Attendi())
     End Sub
 
     <Fact>

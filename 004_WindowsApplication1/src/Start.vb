@@ -707,14 +707,15 @@ Sub RefreshDiagrammi()
 End Sub
 
 ''' <summary>
-''' Uses the same limits as SetDecrIncrBtn. This handler only changes AccCorr; the label and button
-''' states are set by the draw routines.
+''' Uses the same limits as SetDecrIncrBtn. This handler only changes AccCorr and asks for a repaint;
+''' the label and button states are set by the draw routines.
 ''' </summary>
 Private Sub DecrBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DecrBtn.Click
 
     If AccCorr > 1 Or (AccCorr = 1 And QualeDiagramma >= 3) Then
         AccCorr = AccCorr - 1
     End If
+    DiagrammaChr.Invalidate()
 
 End Sub
 
@@ -723,6 +724,7 @@ Private Sub IncrBtn_Click(ByVal sender As System.Object, ByVal e As System.Event
     If AccCorr < nAcc Or (AccCorr = nAcc And QualeDiagramma >= 3) Then
         AccCorr = AccCorr + 1
     End If
+    DiagrammaChr.Invalidate()
 
 End Sub
 
@@ -1065,7 +1067,6 @@ Sub VisualizzaRispostaMassima()
             DiagrammaChr.ChartAreas(0).AxisY.Title = "duttilità richiesta"
     End Select
 
-    OutLbl.Text = ""
     ' The elastic-limit note is shown only for a single record, since RispMax has no entry nAcc +
     ' 1.
     If iMax > 0 And iMin = iMax Then
@@ -1081,6 +1082,8 @@ Sub VisualizzaRispostaMassima()
                 OutLbl.Text = "elastico lineare fino a q=1"
             End If
         End If
+    Else
+        OutLbl.Text = ""
     End If
 
     ' lo estraggo da "parte comune dei diagrammi" in quanto è l' unico caso  in cui la routine di figura non realizza la selezione di touchfit
@@ -1504,12 +1507,13 @@ Function RoundInt(ByVal V As Double) As Integer
 End Function
 
 ''' <summary>
-''' Stores the choice so MostraDiagrammi can restore it after refilling the items.
+''' Stores the choice so MostraDiagrammi can restore it after refilling the items, and redraws.
 ''' </summary>
 Private Sub SelezioneCmb_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelezioneCmb.SelectedIndexChanged
 
     IndiceSelezionato = SelezioneCmb.SelectedIndex
     DiagrammaChr.Visible = True
+    DiagrammaChr.Invalidate()
 
 End Sub
 
