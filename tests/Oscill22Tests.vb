@@ -317,6 +317,18 @@ Public Class Oscill22Tests
     End Sub
 
     <Fact>
+    Public Sub PresetPeriodsAreConfirmedAndUsed()
+        LeggiCartella(1)
+        ' Ok fuori dal timer del Risponditore, che così chiude il messaggio di un rifiuto; poi via il dialogo
+        Apri(F.PeriodiSpettroMnu, Sub(d) d.BeginInvoke(Sub()
+                                                          Compila("AutoBtn2", "")(d)
+                                                          d.Close()
+                                                      End Sub))
+        F.SpettroElMnu.PerformClick()
+        Assert.Equal(0.02, Definizioni.SpettroRisp(1).T(1), 9)      ' 2 x il passo 0.01 del secondo preset
+    End Sub
+
+    <Fact>
     Public Sub DuctilitySpectrumStaysBelowTheElasticOne()
         LeggiCartella(1)
         QuattroPeriodi()

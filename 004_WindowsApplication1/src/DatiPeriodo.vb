@@ -163,13 +163,13 @@ Public Class DatiPeriodo
 
     Private Sub OkBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkBtn.Click
 
-        ' The positivity checks read the text boxes, while the order check uses the stored
-        ' millisecond values.
+        ' The Tmax check reads its box; the other checks use the stored millisecond values, which a
+        ' preset sets without filling the boxes.
         If Val(VirgPunt(TmaxTxt.Text)) <= 0 Then
             MsgBox("il valore di Tmax deve essere maggiore di zero")
             Exit Sub
         End If
-        If Val(VirgPunt(Tsep1Txt.Text)) <= 0 Or Val(VirgPunt(Tsep2Txt.Text)) <= 0 Or Val(VirgPunt(Tsep3Txt.Text)) <= 0 Then
+        If tmpT1 <= 0 Or tmpT2 <= 0 Or tmpT3 <= 0 Then
             MsgBox("il valore di T deve essere maggiore di zero")
             Exit Sub
         End If
@@ -179,7 +179,7 @@ Public Class DatiPeriodo
             MsgBox("i valori di T devono essere in ordine crescente")
             Exit Sub
         End If
-        If Val(VirgPunt(dT1Txt.Text)) <= 0 Or Val(VirgPunt(dT2Txt.Text)) <= 0 Or Val(VirgPunt(dT3Txt.Text)) <= 0 Or Val(VirgPunt(dT4Txt.Text)) <= 0 Then
+        If tmpDT1 <= 0 Or tmpDT2 <= 0 Or tmpDT3 <= 0 Or tmpDT4 <= 0 Then
             MsgBox("il valore di dT deve essere maggiore di zero")
             Exit Sub
         End If
