@@ -153,7 +153,7 @@ Sub OutputExcel_Aste(ByRef Txt As Testo, ByVal First As Boolean, ByVal z As Inte
     Dim c As Integer, j As Integer
     If First Then AggiungiRiga(Txt, "telaio" & vbTab & "carico" & vbTab & "asta" & vbTab & "nodo1" & vbTab & "nodo2" & vbTab & "tipo" & vbTab & "sezione" & vbTab & "M1" & vbTab & "M2" & vbTab & "V1" & vbTab & "V2" & vbTab & "N1" & vbTab & "N2")
     For c = 1 To Tel.nCar
-        If Not (Tel.Car(c).QN > 0 Or Tel.Car(c).QA > 0 Or Tel.Car(c).MoAn) Then Continue For
+        If Tel.Ris(c).M1 Is Nothing Then Continue For      ' caso senza risultati, come in RigheAste
         With Tel.Ris(c)
             For j = 1 To Tel.Aste
                 AggiungiRiga(Txt, z & vbTab & c & vbTab & j & vbTab & Tel.Estr(j, 1) & vbTab & Tel.Estr(j, 2) & vbTab & Tel.TipoAsta(j) & vbTab & Sez.Sigla(Tel.NT(j)) _
@@ -167,7 +167,7 @@ Sub OutputExcel_SpoNod(ByRef Txt As Testo, ByVal First As Boolean, ByVal z As In
     Dim c As Integer, i As Integer
     If First Then AggiungiRiga(Txt, "telaio" & vbTab & "carico" & vbTab & "nodo" & vbTab & "x" & vbTab & "y" & vbTab & "vx" & vbTab & "vy" & vbTab & "rotaz.x1000")
     For c = 1 To Tel.nCar
-        If Not (Tel.Car(c).QN > 0 Or Tel.Car(c).QA > 0 Or Tel.Car(c).MoAn) Then Continue For
+        If Tel.Ris(c).vx Is Nothing Then Continue For
         With Tel.Ris(c)
             For i = 1 To Tel.Nodi
                 AggiungiRiga(Txt, z & vbTab & c & vbTab & i & vbTab & Str(Tel.X(i)) & vbTab & Str(Tel.Y(i)) & vbTab & Str(.vx(i)) & vbTab & Str(.vy(i)) & vbTab & Str(.rot(i)))
@@ -180,7 +180,7 @@ Sub OutputExcel_SpoTrav(ByRef Txt As Testo, ByVal First As Boolean, ByVal z As I
     Dim c As Integer, k As Integer
     If First Then AggiungiRiga(Txt, "telaio" & vbTab & "carico" & vbTab & "traverso" & vbTab & "assoluto" & vbTab & "relativo")
     For c = 1 To Tel.nCar
-        If Not (Tel.Car(c).QN > 0 Or Tel.Car(c).QA > 0 Or Tel.Car(c).MoAn) Then Continue For
+        If Tel.Ris(c).SpAs Is Nothing Then Continue For
         With Tel.Ris(c)
             For k = 1 To Tel.Ntr
                 AggiungiRiga(Txt, z & vbTab & c & vbTab & k & vbTab & Str(.SpAs(k) * 1000) & vbTab & Str(.SpRe(k) * 1000))
