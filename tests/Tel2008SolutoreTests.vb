@@ -183,6 +183,16 @@ Public Class Tel2008SolutoreTests
         Assert.Equal(segno * Math.Sqrt(fm.RMod(1).M1(1) ^ 2 + fm.RMod(2).M1(1) ^ 2), t.Ris(1).M1(1), 6)
     End Sub
 
+    ''' <summary>Spettri DM 2008 (SLU e SLD) con un suolo di più lettere: S e TC sono quelli del suolo C.</summary>
+    <Theory>
+    <InlineData("7,0.25,2.5,0.3,3.9,C1,T1")>
+    <InlineData("8,0.25,2.5,0.3,5,C1,T1")>
+    Public Sub SpettroDM2008ColSuoloDiPiuLettere(spettro As String)
+        Leggi(Testa & "3,2,1/1,1/0,0,111/0,3,000/0,6,000/3,0/" & Sez & "T,1,2,1/T,2,3,1/M=1/0,0/40/" & spettro & "/")
+        Assert.Equal(1.325, TelG.Car(1).Spettro.S, 6)
+        Assert.Equal(0.3 * 1.05 * 0.3 ^ -0.33, TelG.Car(1).Spettro.TC, 6)
+    End Sub
+
     ''' <summary>Con SovrCQC l'inviluppo è la combinazione quadratica completa con i coefficienti Rgrec.</summary>
     <Fact>
     Public Sub AnalisiModaleCQC()

@@ -180,7 +180,7 @@ Module MoAna
                     EcoDati(tEco, "'--- categoria topografica: """ & S.CatTop & """", ER <> 0)
 
                     ' Both checks run before Parametro_Ss and Parametro_Cc, which return 0 for a
-                    ' soil they do not match.
+                    ' soil whose first letter they do not match.
                     If [iS] = 0 Then
                         MsgBox("Esecuzione interrotta: il tipo di suolo """ & S.Suolo & """ non è ammissibile",
                         MsgBoxStyle.Exclamation, "Errore durante la lettura dei dati")
@@ -255,11 +255,11 @@ Module MoAna
     End Sub
 
     ''' <summary>
-    ''' The soil must be exactly one letter A–E, otherwise the result is 0. TC_star must be positive
-    ''' because of the negative exponents.
+    ''' The soil is taken by its first letter A–E, as InputSpettro checks it, otherwise the result is 0.
+    ''' TC_star must be positive because of the negative exponents.
     ''' </summary>
     Private Function Parametro_Cc(ByVal suolo As String, ByVal TC_star As Double) As Double
-        Select Case suolo
+        Select Case Left(suolo, 1)
             Case "A" : Parametro_Cc = 1.0
             Case "B" : Parametro_Cc = 1.1 * TC_star ^ -0.2
             Case "C" : Parametro_Cc = 1.05 * TC_star ^ -0.33
@@ -269,11 +269,11 @@ Module MoAna
     End Function
 
     ''' <summary>
-    ''' Linear in Fo·ag and clamped to a range for each soil. The soil must be exactly one letter
+    ''' Linear in Fo·ag and clamped to a range for each soil. The soil is taken by its first letter
     ''' A–E, otherwise the result is 0. Example: soil D with Fo·ag = 0.75 gives 2.4 - 1.125 = 1.275.
     ''' </summary>
     Private Function Parametro_Ss(ByVal suolo As String, ByVal ag As Double, ByVal Fo As Double) As Double
-        Select Case suolo
+        Select Case Left(suolo, 1)
             Case "A" : Parametro_Ss = 1.0
             Case "B"
                 Parametro_Ss = 1.4 - 0.4 * Fo * ag
