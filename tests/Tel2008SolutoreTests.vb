@@ -136,7 +136,7 @@ Public Class Tel2008SolutoreTests
         Assert.Equal(0, t.Ris(1).M2(1), 6)
     End Sub
 
-    ''' <summary>Vincolo cedevole in punta alla mensola, di rigidezza pari a quella della mensola.</summary>
+    ''' <summary>Vincolo cedevole in punta alla mensola, di rigidezza pari a quella della mensola; col sistema tecnico le sue azioni sono stampate in t e tm.</summary>
     <Fact>
     Public Sub VincoloCedevole()
         Dim k = 3 * EI / 27
@@ -144,6 +144,11 @@ Public Class Tel2008SolutoreTests
         Assert.Equal(-10 / (2 * k) * 1000, t.Ris(1).vy(2), 6)
         Assert.Equal(-15, t.Ris(1).M1(1), 6)
         Assert.Equal(0, t.Ris(1).SqF(2, 2), 6)
+        ' sistema tecnico: le azioni sui vincoli elastici sono in t e tm
+        Calcola(Testa & "2,1,0/1,1/0,0,111/3,0,0C0,1000/SISTEC/300000,0.2/R,0.3,0.5,1/T,1,2,1/1,0/2,0,-1,0/")
+        StampaGen(TxtOut, TelG)
+        Dim righe = TxtOut.a.ToList()
+        Assert.Equal("nodo        Fx (t)       Fy (t)       M (tm)", righe(righe.IndexOf("AZIONI SUI VINCOLI ELASTICI") + 2))
     End Sub
 
     ''' <summary>Deformabilità a taglio (DefTag): la freccia cresce di PL/(G A/chi), G dal materiale o 0.45 E.</summary>

@@ -523,7 +523,11 @@ Sub OutputRisGen(ByRef Txt As Testo, ByRef SistInt As Boolean, ByRef IZ As Integ
                 AggiungiRiga(Txt, "")
                 AggiungiRiga(Txt, "AZIONI SUI VINCOLI ELASTICI")
                 AggiungiRiga(Txt, "")
-                AggiungiRiga(Txt, "nodo        Fx (kN)      Fy (kN)      M (kNm)")
+                If SistInt Then
+                    AggiungiRiga(Txt, "nodo        Fx (kN)      Fy (kN)      M (kNm)")
+                Else
+                    AggiungiRiga(Txt, "nodo        Fx (t)       Fy (t)       M (tm)")
+                End If
                 AggiungiRiga(Txt, "")
                 ii = 1
             End If
