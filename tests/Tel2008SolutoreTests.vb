@@ -208,10 +208,11 @@ Public Class Tel2008SolutoreTests
         Assert.Equal(Math.Sign(fm.RMod(fm.ModPrinc).vx(3)) * atteso, t.Ris(1).vx(3), 6)
     End Sub
 
-    ''' <summary>Struttura labile, anche con un traverso (portale su cerniere, trave a pendolo): messaggio e calcolo interrotto.</summary>
+    ''' <summary>Struttura labile, anche con un traverso (portale su cerniere, trave a pendolo) e in un caso modale: messaggio e calcolo interrotto.</summary>
     <Theory>
     <InlineData("2,1,0/1,1/0,0,100/3,0,000/" & Sez & "T,1,2,1/1,0/2,0,-10,0/")>
     <InlineData("4,3,1/1,1/0,0,110/0,3.5,000/6,3.5,000/6,0,110/2,3,0/" & Sez & "T,1,2,1/P,2,3,1/T,4,3,1/1,0/2,50,0,0/")>
+    <InlineData("4,3,1/1,1/0,0,110/0,3.5,000/6,3.5,000/6,0,110/2,3,0/" & Sez & "T,1,2,1/P,2,3,1/T,4,3,1/M=1/0,0/50/1,2,0,0.3,4,0.3/")>
     Public Sub StrutturaLabileInterrompeIlCalcolo(telaio As String)
         Dim er As Boolean
         Leggi(Testa & telaio)

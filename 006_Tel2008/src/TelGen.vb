@@ -202,6 +202,10 @@ Module TelGen
         ' The factored KTT/KTA/KAA and the lateral matrix Klat must exist before the case loop.
         ' Static cases solve with the first three, and modal cases use Klat.
         Triangolarizza(RigSol, mss, TelG.KTT, TelG.KTA, TelG.KAA, TelG.Klat, Err)
+        If Err > 0 Then
+            ER = True
+            Exit Sub
+        End If
 
 
         Dim Debug As Boolean
