@@ -627,9 +627,9 @@ Module MoAna
         ' ..................................... inizializzazione della matrice modale
         For I = 1 To N : P1(I, I) = 1 : Next I
         ' One degree of freedom needs no rotation: the eigenvalue is A(1,1)/B(1,1) and the
-        ' eigenvector is left as 1.
+        ' eigenvector is 1/sqrt(B(1,1)), mass-normalized as below.
         If N = 1 Then
-            EigVal(1) = D(1) : EigVet(1, 1) = P1(1, 1) : Exit Sub
+            EigVal(1) = D(1) : EigVet(1, 1) = P1(1, 1) / Math.Sqrt(B(1, 1)) : Exit Sub
         End If
 
         ' ..................................... inizio delle iterazioni di Jacobi
