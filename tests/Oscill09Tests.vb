@@ -77,6 +77,12 @@ Public Class Oscill09Tests
         Assert.Equal(2 + 105, righe.Length)
         Assert.StartsWith("0.02", righe(2).Trim())
         Assert.StartsWith("3", righe(106).Trim())
+        ' The acceleration comes from the same elastoplastic run as the rest of the row: there it is
+        ' -(c v + fs)/m with |fs| <= m u2y and c/m = 4 pi xi / T, xi = 0.05.
+        For r = 2 To 106
+            Dim c = righe(r).Split({" "c}, StringSplitOptions.RemoveEmptyEntries).Select(Function(x) Val(x)).ToArray()
+            Assert.InRange(c(3), 0, 1.01 * (c(4) + 4 * Math.PI * 0.05 / c(0) * c(2)))
+        Next
     End Sub
 
 End Class

@@ -111,7 +111,10 @@ Friend Class frmOscill
 			' displacement dS/DKDS.
 			If Pwg < QEL_delta * (Pu) Then GoTo 8600
 		Next Dknij
-8600:	SAMV1((z)) = PGA(NU, U2)
+8600:	For i = 1 To NU
+			AU2_tot(i) = AU2_t(i) + SW(i)
+		Next i
+		SAMV1((z)) = PGA(NU, U2)
 		SADV1((z)) = PGA(NU, U2P)
 		SAAV1((z)) = PGA(NU, AU2_tot)
 		
