@@ -114,4 +114,15 @@ Public Class Pd005Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub PreparaGeometriaTakesARectangleWithNoConcrete()
+        ' SezRettToGen turns a zero width into an outline with no vertices: only the four corner bars remain.
+        Dim SezNC, SezC As SezioneGen
+        Dim nEleNC, nEleC, nEleS As Integer
+        Dim EleNC(), EleC(), EleS() As Elemento
+        PreparaGeometria("R", New SezioneRett With {.B = 0, .H = 700}, Nothing, 40, New ArmaturaRettangolo With {.DbSpiSup = 20, .DbSpiInf = 20}, Nothing,
+                         0, 10, True, SezNC, SezC, nEleNC, EleNC, nEleC, EleC, nEleS, EleS)
+        Assert.Equal({0, 0, 0, 4}, {SezC.nP, nEleNC, nEleC, nEleS})
+    End Sub
+
 End Class

@@ -618,6 +618,11 @@ Module DiscrSez
 
 
         SezNC.Prop = ProprSezGen(SezNC)
+        ' A zero B or H gives no vertices (SezRettToGen): there is no concrete to divide, only the bars.
+        If SezNC.nP = 0 Then
+            SezC = SezNC : nEleC = 0 : nEleNC = 0
+            Exit Sub
+        End If
         SezNC.yMin = Min1(1, SezNC.nP, SezNC.yP)
         SezNC.yMax = Max1(1, SezNC.nP, SezNC.yP)
 
