@@ -30,6 +30,11 @@ Public Class Oscill09Tests
         Assert.InRange(CDbl(Val(t0(3))), 170, 185)
         Assert.StartsWith("0.02,", righe(2))
         Assert.StartsWith("3,", righe(106))
+        ' As in 003: the acceleration is that of the elastoplastic run, within Nres + c/m v, c/m = 4 pi 0.05 / T.
+        For r = 2 To 106
+            Dim c = righe(r).Split(","c).Select(Function(x) Val(x)).ToArray()
+            Assert.InRange(c(3), 0, 1.01 * (c(4) + 4 * Math.PI * 0.05 / c(0) * c(2)))
+        Next
     End Sub
 
     <Theory>

@@ -209,8 +209,10 @@ Module Oscill
                             Exit For
                         End If
                     Next Nres
-                    ' Sup and Svp come from the last elastoplastic run. Spa still holds Spa1 from
-                    ' the elastic run above.
+                    For i = 1 To nStep
+                        Spa1(i) = ug2(i) + ug(i)
+                    Next i
+                    ' Sup, Svp and Spa come from the last elastoplastic run.
                     Sup(e) = PGA(nStep, ut)
                     Svp(e) = PGA(nStep, ug1)
                     Spa(e) = PGA(nStep, Spa1)
