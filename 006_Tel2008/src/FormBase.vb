@@ -52,11 +52,10 @@ Public Class FormBase
 
         ' Batch mode only. Without data the window opens normally.
         If Info.EseguiEChiudi And Not NoDati Then
-            Const PercEStior As String = "F:\__Da attenzionare\___Esposito 2008\2010-sett\"
-            Info.FI = PercEStior & "Cj_x_TelSpa"
-            Info.FO = PercEStior & NomeFileSenzaEst(Info.FI) & ".out"
+            ' Without a FileOut or /OUT= the report goes next to the input file, with extension .out.
+            If Info.FO = "" Then Info.FO = IO.Path.Combine(PercorsoFile(Info.FI), NomeFileSenzaEst(Info.FI) & ".out")
             ApriFileDati(NoDati)
-            If NoDati Then Stop
+            If NoDati Then Exit Sub
             ' The report buffer is emptied so the calculation and printing write to an empty text.
             ResetTesto(TxtOut)
 
