@@ -34,9 +34,11 @@ Module Grafica
         Ly = (YM1 - YM) * 1000.0#
         Ly1 = (0.8 * PixH) * Info.ScalaPy
 
-        ' The larger ratio wins, so the frame fits within 80% of the drawing area in both
-        ' directions.
-        AutoScaleL = Int(Math.Max(Lx / Lx1, Ly / Ly1) + 0.5)
+        ' The larger ratio wins and is rounded up, so the frame fits within 80% of the drawing
+        ' area in both directions. The result is at least 1, because Punto divides by this scale.
+        AutoScaleL = Math.Ceiling(Math.Max(Lx / Lx1, Ly / Ly1))
+
+        If AutoScaleL = 0 Then AutoScaleL = 1
 
     End Function
     '========================================================================================================
@@ -157,6 +159,7 @@ Module Grafica
             Next J
 
         Next Asta
+        PenDiagr.Dispose()
     End Sub
     Public Sub DisegnaNodi(ByVal NodoEvid As Short, ByVal e As System.Windows.Forms.PaintEventArgs, ByVal IZ As Integer, ByVal X() As Double, ByVal Y() As Double, ByVal Op As System.Drawing.Point)
         'Disegna i nodi
@@ -189,6 +192,7 @@ Module Grafica
                 e.Graphics.DrawLine(PenStruttura, PPI, PPJ)
             End If
         Next I
+        PenStruttura.Dispose() : PenAstaEvid.Dispose()
     End Sub
     '========================================================================================================
     Public Sub DisegnaVincoli(ByVal e As System.Windows.Forms.PaintEventArgs, ByVal IZ As Integer, ByVal X() As Double, ByVal Y() As Double, ByVal V() As String, ByVal Op As System.Drawing.Point)
@@ -211,6 +215,7 @@ Module Grafica
                 e.Graphics.DrawString(V(I), Font, Brushes.Blue, PP2)
             End If
         Next I
+        Font.Dispose() : PenVinc.Dispose()
     End Sub
     '========================================================================================================
     Public Sub DisegnaVincoliTraversi(ByVal e As System.Windows.Forms.PaintEventArgs, ByVal IZ As Integer, ByVal X() As Double, ByVal Y() As Double, ByVal KZ As Integer, ByVal NI() As Integer, ByVal Op As System.Drawing.Point)
@@ -239,6 +244,7 @@ Module Grafica
             End While
             I = I + 1
         Next J
+        Font.Dispose() : PenVinc.Dispose()
 
     End Sub
     Public Function Punto(ByVal Op As System.Drawing.Point, ByVal X As Double, ByVal Y As Double) As System.Drawing.Point
