@@ -192,6 +192,21 @@ M=1
         Assert.True(Scala.AutoN)
     End Sub
 
+    ' rapporto tra lo schema (5 x 3 m) e l'80% del disegno: 1.4 si arrotondava a 1 e lo schema usciva dal disegno,
+    ' sotto 0.5 la scala era 0
+    <Theory>
+    <InlineData(1.4)>
+    <InlineData(0.3)>
+    Public Sub LaScalaAutomaticaTieneLoSchemaNelDisegno(rapporto As Double)
+        Dim f = Principale(Portale)
+        Info.ScalaPx = CSng(5000 / (rapporto * 0.8 * (f.Width - 10)))
+        Info.ScalaPy = CSng(3000 / (rapporto * 0.8 * (f.Height - 60)))
+        Disegno(f)
+        Assert.True(Scala.Ls >= 1)
+        Assert.InRange(5000 / Scala.Ls / Info.ScalaPx, 1, 0.8 * (f.Width - 10))
+        Assert.InRange(3000 / Scala.Ls / Info.ScalaPy, 1, 0.8 * (f.Height - 60))
+    End Sub
+
     <Fact>
     Public Sub ImpostazioniCalcolo()
         Dim f = Principale(Portale)
@@ -310,7 +325,7 @@ M=1
 
 End Class
 
-''' <summary>Esci ends the process (End): the exe runs as a process, clicked with xdotool.</summary>
+''' <summary>Esci and batch mode (/E) end the process (End): the exe runs as a process, clicked with xdotool.</summary>
 <Collection("Processi")>
 Public Class Tel2008ProcessiTests
 
@@ -329,6 +344,21 @@ Public Class Tel2008ProcessiTests
             Next
             Assert.True(p.HasExited)
             Assert.Equal(0, p.ExitCode)
+        Finally
+            Chiudi(p)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub EseguiEChiudiCalcolaIlFileDatoEScriveLaRelazioneAccanto()
+        Dim dati = CartellaTemporanea()
+        Dim fi = Path.Combine(dati, "telaio.inp")
+        File.WriteAllText(fi, "TELGEN 5.1/Mensola/2,1,0/1,1/0,0,111/0,3,000/30000,0.2/R,0.3,0.3,1/T,1,2,1/1,0/2,10,0,0/".Replace("/", vbLf))
+        Dim p = AvviaProgramma(Eseguibile("006_Tel2008", "Tel2008.exe"), CartellaTemporanea(), "/E ""/INP=" & fi & """")
+        Try
+            Assert.True(p.WaitForExit(60000))
+            Assert.Contains(File.ReadAllLines(Path.Combine(dati, "telaio.out")), Function(r) r.Contains(fi))
+            Assert.True(File.Exists(Path.Combine(dati, "telaio.SPN")))
         Finally
             Chiudi(p)
         End Try
