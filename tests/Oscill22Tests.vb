@@ -320,12 +320,15 @@ Public Class Oscill22Tests
     Public Sub PresetPeriodsAreConfirmedAndUsed()
         LeggiCartella(1)
         ' Ok fuori dal timer del Risponditore, che così chiude il messaggio di un rifiuto; poi via il dialogo
+        ' con Tmax sotto i 3 s di partenza le bande del preset seguono Tmax
         Apri(F.PeriodiSpettroMnu, Sub(d) d.BeginInvoke(Sub()
-                                                          Compila("AutoBtn2", "")(d)
+                                                          Compila("AutoBtn2", "", "TmaxTxt", "1")(d)
                                                           d.Close()
                                                       End Sub))
         F.SpettroElMnu.PerformClick()
-        Assert.Equal(0.02, Definizioni.SpettroRisp(1).T(1), 9)      ' 2 x il passo 0.01 del secondo preset
+        Dim sp = Definizioni.SpettroRisp(1)
+        Assert.Equal(0.02, sp.T(1), 9)      ' 2 x il passo 0.01 del secondo preset
+        Assert.Equal(1.0, sp.T(sp.nT), 9)
     End Sub
 
     <Fact>

@@ -56,6 +56,9 @@ Public Class DatiPeriodo
         Else
             tmpTmax = Val(VirgPunt(TmaxTxt.Text))
         End If
+        ' A preset's boundaries are fractions of Tmax, so they follow the new value.
+        If AutoBtn1.Checked Then AutoBtn1_CheckedChanged(sender, e)
+        If AutoBtn2.Checked Then AutoBtn2_CheckedChanged(sender, e)
         Controlla_AutoBtn()
     End Sub
 
