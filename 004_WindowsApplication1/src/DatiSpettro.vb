@@ -91,9 +91,9 @@ Public Class DatiSpettro
         ' When TipoLegame is 1, only the damping is checked and saved. The ductility and model
         ' parameters are left untouched.
         If Legame.TipoLegame = 1 Then GoTo no_legame
-        ' Ductility is range-checked only for the Takeda-Otani model. Val gives 0 for empty or
+        ' Ductility is range-checked for both nonlinear models. Val gives 0 for empty or
         ' non-numeric text, so a blank field fails this check.
-        If compBtn2.Checked And Val(VirgPunt(DuttTxt.Text)) < 1 Then
+        If Val(VirgPunt(DuttTxt.Text)) < 1 Then
             MsgBox("il valore della duttilità deve essere maggiore o uguale a 1")
             Exit Sub
         End If
