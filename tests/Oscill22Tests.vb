@@ -33,13 +33,16 @@ Public Class Oscill22Tests
         Next
     End Sub
 
-    ''' <summary>Un accelerogramma nel formato del programma: sinusoide di ampiezza amp (m/s2) e periodo tp, 2 s.</summary>
-    Private Function Accelerogramma(nome As String, amp As Double, tp As Double) As String
+    ''' <summary>
+    ''' Un accelerogramma nel formato del programma: sinusoide di ampiezza amp (m/s2) e periodo tp, 2 s; il suolo
+    ''' sta fermo per i primi quiete centesimi di secondo.
+    ''' </summary>
+    Private Function Accelerogramma(nome As String, amp As Double, tp As Double, Optional quiete As Integer = 0) As String
         Dim righe As New List(Of String) From {"ACCELEROGRAMMA DI PROVA", "sito".PadRight(36) & nome}
         Dim riga = ""
         For i = 0 To 200
             riga &= (i / 100).ToString("0.00", CultureInfo.InvariantCulture).PadLeft(6) &
-                    (amp * Math.Sin(2 * Math.PI * i / 100 / tp)).ToString("0.000", CultureInfo.InvariantCulture).PadLeft(6)
+                    (amp * Math.Sin(2 * Math.PI * Math.Max(i - quiete, 0) / 100 / tp)).ToString("0.000", CultureInfo.InvariantCulture).PadLeft(6)
             If i Mod 3 = 2 Then righe.Add(riga) : riga = ""
         Next
         If riga <> "" Then righe.Add(riga)
@@ -63,13 +66,18 @@ Public Class Oscill22Tests
                End Sub
     End Function
 
-    ''' <summary>Risposta che scrive i testi dati (nome, testo, nome, testo ...) come farebbe l'utente, poi preme Ok.</summary>
+    ''' <summary>
+    ''' Risposta che scrive i testi dati (nome, testo, nome, testo ...) come farebbe l'utente, poi preme Ok. Un
+    ''' bottone di scelta è scelto; una casella è spuntata se il testo non è vuoto, tolta se lo è.
+    ''' </summary>
     Private Shared Function Compila(ParamArray campi() As String) As Action(Of Form)
         Return Sub(d)
                    For i = 0 To campi.Length - 1 Step 2
                        Dim c = Controllo(d, campi(i))
                        If TypeOf c Is RadioButton Then
                            CType(c, RadioButton).Checked = True
+                       ElseIf TypeOf c Is CheckBox Then
+                           CType(c, CheckBox).Checked = campi(i + 1) <> ""
                        Else
                            c.Text = campi(i + 1)
                            GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
@@ -216,6 +224,20 @@ Public Class Oscill22Tests
         Assert.True(t.ForRMax > t.Fy * 1.001)
         Assert.NotEqual(r.SpoMax, t.SpoMax, 3)
         Assert.Equal(3, Definizioni.Legame.TipoLegame)
+    End Sub
+
+    <Fact>
+    Public Sub DampingThatFollowsTheStiffnessStartsFromRest()
+        ' suolo fermo per 0.1 s: il primo passo non ha incremento di spostamento
+        Apri(F.LeggiAccMnu, Scegli(Accelerogramma("QUIETE", 2, 0.5, 10)), Premi("Ok"))
+        F.RispostaLMnu.PerformClick()
+        Dim fisso = Definizioni.RispOsc(1)
+        ' per il legame lineare la rigidezza del passo è kEl: lo smorzamento resta quello fisso
+        Apri(F.DatiOscillMnu, Compila("smorzChk", ""))
+        F.RispostaLMnu.PerformClick()
+        Dim r = Definizioni.RispOsc(1)
+        Assert.Equal(fisso.Spo(fisso.nVal), r.Spo(r.nVal), 6)
+        Assert.Equal(fisso.SpoMax, r.SpoMax, 6)
     End Sub
 
     <Fact>

@@ -52,10 +52,10 @@ Module Oscill
         Next i
 
 
-        uMax = MaxAbsD(nPassi, u)
-        u1Max = MaxAbsD(nPassi, u1)
-        u2_assMax = MaxAbsD(nPassi, u2_ass)
-        fsMax = MaxAbsD(nPassi, fs)
+        uMax = MaxAbsD(nPassi + 1, u)
+        u1Max = MaxAbsD(nPassi + 1, u1)
+        u2_assMax = MaxAbsD(nPassi + 1, u2_ass)
+        fsMax = MaxAbsD(nPassi + 1, fs)
 
 
         ' attenzione: l'input potrebbe avere variato la resistenza !
@@ -840,10 +840,11 @@ Module Oscill
             'verifica legame costitutivo
             fs_f = OrdinataLegame(u_i, fs_i, epsPrec, Legame)
 
-            If Not smorzFisso Then
+            If Not smorzFisso And eps <> 0 Then
 
                 ' With non-fixed damping the damping coefficient follows the stiffness of the
-                ' current increment, |fs_f - fs_i|/eps, so a and numer are rebuilt on every pass.
+                ' current increment, |fs_f - fs_i|/eps, so a and numer are rebuilt on every pass. A
+                ' zero increment has no stiffness of its own and keeps the previous a and numer.
                 PassoIntegrazione_CalcolaCoeff(dt, u1_i, u2_i, dU, beta, gamma, m, smorzPerc, Math.Abs((fs_f - fs_i) / eps), a, numer)
 
             End If
