@@ -159,6 +159,22 @@ Public Class Oscill22Tests
         Assert.Equal(5, Definizioni.nAcc)
         Assert.Equal({"REC-1", "REC-2", "REC-3", "REC-4", "REC-5"}, Enumerable.Range(1, 5).Select(Function(i) Definizioni.Accel(i).Commento).OrderBy(Function(s) s))
         Assert.True(F.FragMnu.Enabled)
+        ' senza il sito nel formato nessuna riga dà il sito
+        Apri(F.CartellaAccMnu, Scegli(Path.Combine(Cartella, "REC-1.txt")), Compila("TitoloChk", ""))
+        Assert.All(Enumerable.Range(1, 5), Sub(i) Assert.Equal("", Definizioni.Accel(i).Commento))
+    End Sub
+
+    <Fact>
+    Public Sub CancellingTheFolderFormatKeepsTheRecordsAndTheChart()
+        LeggiCartella(2)
+        F.RispostaLMnu.PerformClick()
+        Disegna()
+        Accelerogramma("REC-3", 2, 0.9)
+        Apri(F.CartellaAccMnu, Scegli(Path.Combine(Cartella, "REC-1.txt")), Premi("Annulla"))
+        Assert.Equal(2, Definizioni.nAcc)
+        Assert.Equal(201, Definizioni.Accel(2).nCop)
+        Disegna()
+        Assert.StartsWith("REC-", F.DiagrammaChr.Titles("Titolo").Text)
     End Sub
 
     ' ------------------------------------------------------------------ risposta

@@ -244,14 +244,19 @@ Private Sub CartellaAccMnu_Click(ByVal sender As Object, ByVal e As System.Event
     ApriFil.ShowDialog()
     If ApriFil.FileName <> "" Then
         FileAcc = ApriFil.FileName
-        ReDim NomeFil(0)
-        PercorsoCartella = PercorsoFile(FileAcc)
-        ' The folder holds at least the chosen file, so nAcc is at least 1.
-        IndividuaFile(PercorsoCartella, nAcc, NomeFil)
-        ReDim Accel(nAcc), RispOsc(nAcc), RispMax(nAcc)
-        AccCorr = 1
         DatiAccelerogamma.ShowDialog()
         If Prosegui Then
+            ' As for a single file, a format without the site reads it from no line.
+            If Not SitoAcc Then
+                RigaSito = 0
+            End If
+            ' Records and results are replaced only once the format is confirmed.
+            ReDim NomeFil(0)
+            PercorsoCartella = PercorsoFile(FileAcc)
+            ' The folder holds at least the chosen file, so nAcc is at least 1.
+            IndividuaFile(PercorsoCartella, nAcc, NomeFil)
+            ReDim Accel(nAcc), RispOsc(nAcc), RispMax(nAcc)
+            AccCorr = 1
             For iFile = 1 To nAcc
                 NF = NomeFil(iFile)
                 LeggiAccelerogramma(NF, RigaSito, IniSito, LeggiDt, dt, RigaDt, nRigS, nCarC, u2scale, Accel(iFile).Commento, Accel(iFile).nCop, Accel(iFile).x, Accel(iFile).y)
