@@ -326,6 +326,23 @@ Public Class Oscill22Tests
         Assert.Equal(NumFormat("P(spo > #.### m)", s.SpoLim * 2), F.DiagrammaChr.ChartAreas(0).AxisY.Title)
     End Sub
 
+    <Fact>
+    Public Sub IdenticalRecordsGiveTheirValueAsEveryFractileAndAStepFragility()
+        For i = 1 To 5
+            Accelerogramma("REC-" & i, 2, 0.5)
+        Next
+        Apri(F.CartellaAccMnu, Scegli(Path.Combine(Cartella, "REC-1.txt")), Premi("Ok"))
+        Apri(F.FragMnu, Compila("fyTxt", "300"))
+        Dim s = Definizioni.RispStat
+        For i = 1 To 100
+            Dim spo = Definizioni.RispMax(1).Spo(i)
+            Assert.Equal(spo, s.Spo16(i), 7)
+            Assert.Equal(spo, s.Spo84(i), 7)
+            Assert.Equal(If(spo > s.SpoLim, 1.0, 0.0), s.Frag(i))
+        Next
+        Disegna()
+    End Sub
+
     ' ------------------------------------------------------------------ spettri
 
     ''' <summary>Periodi 0.2, 0.4, 0.6 e 1.0 s, definiti dall'utente.</summary>

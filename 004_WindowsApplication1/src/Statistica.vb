@@ -16,7 +16,7 @@ Module Statistica
         For i = 1 To RispStat.nVal
             ' This is P[D > SpoLim] for a lognormal D, i.e. Phi((Lambda - ln SpoLim) / Zita). If
             ' Zita is 0 and the numerator is not, the ratio is infinite and ValDNSC returns 0 or
-            ' 1.
+            ' 1; if the numerator is 0 too, it returns 0.
             Frag(i) = ValDNSC((RispStat.SpoLambda(i) - Lam) / RispStat.SpoZita(i))
         Next
     End Sub
@@ -62,8 +62,9 @@ Module Statistica
         Next
 
         Mu = SommaErre / nVal
-        ' Sample standard deviation (n - 1 divisor), so nVal must be at least 2.
-        Sigma = Math.Sqrt((SommaErre2 - nVal * Mu ^ 2) / (nVal - 1))
+        ' Sample standard deviation (n - 1 divisor), so nVal must be at least 2. Equal values can
+        ' round to a slightly negative difference, which counts as zero.
+        Sigma = Math.Sqrt(Math.Max((SommaErre2 - nVal * Mu ^ 2) / (nVal - 1), 0))
         If Sigma = 0 Then
             Zita = 0
         Else
@@ -179,10 +180,12 @@ Module Statistica
         Dim res As Double
 
         xxx = xx / dx
-        xInt = CInt(Int(xxx))
-        If xx >= xMax Then
+        ' NaN (Zita 0 and the limit at the common value, which no record exceeds) takes this branch
+        ' too, and ends as 0 below since NaN <> NaN.
+        If xx >= xMax Or Double.IsNaN(xx) Then
             res = 1
         Else
+            xInt = CInt(Int(xxx))
             ' Outside the table's 0 to 5 range the value is taken as 1. Inside, it interpolates
             ' linearly between neighbouring entries: x = 1.234 gives xxx = 123.4, between
             ' DNSC(123) and DNSC(124). Since xx < 5, xInt + 1 stays within 500.
