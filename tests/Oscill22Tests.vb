@@ -33,13 +33,16 @@ Public Class Oscill22Tests
         Next
     End Sub
 
-    ''' <summary>Un accelerogramma nel formato del programma: sinusoide di ampiezza amp (m/s2) e periodo tp, 2 s.</summary>
-    Private Function Accelerogramma(nome As String, amp As Double, tp As Double) As String
+    ''' <summary>
+    ''' Un accelerogramma nel formato del programma: sinusoide di ampiezza amp (m/s2) e periodo tp, 2 s; il suolo
+    ''' sta fermo per i primi quiete centesimi di secondo.
+    ''' </summary>
+    Private Function Accelerogramma(nome As String, amp As Double, tp As Double, Optional quiete As Integer = 0) As String
         Dim righe As New List(Of String) From {"ACCELEROGRAMMA DI PROVA", "sito".PadRight(36) & nome}
         Dim riga = ""
         For i = 0 To 200
             riga &= (i / 100).ToString("0.00", CultureInfo.InvariantCulture).PadLeft(6) &
-                    (amp * Math.Sin(2 * Math.PI * i / 100 / tp)).ToString("0.000", CultureInfo.InvariantCulture).PadLeft(6)
+                    (amp * Math.Sin(2 * Math.PI * Math.Max(i - quiete, 0) / 100 / tp)).ToString("0.000", CultureInfo.InvariantCulture).PadLeft(6)
             If i Mod 3 = 2 Then righe.Add(riga) : riga = ""
         Next
         If riga <> "" Then righe.Add(riga)
@@ -63,13 +66,18 @@ Public Class Oscill22Tests
                End Sub
     End Function
 
-    ''' <summary>Risposta che scrive i testi dati (nome, testo, nome, testo ...) come farebbe l'utente, poi preme Ok.</summary>
+    ''' <summary>
+    ''' Risposta che scrive i testi dati (nome, testo, nome, testo ...) come farebbe l'utente, poi preme Ok. Un
+    ''' bottone di scelta è scelto; una casella è spuntata se il testo non è vuoto, tolta se lo è.
+    ''' </summary>
     Private Shared Function Compila(ParamArray campi() As String) As Action(Of Form)
         Return Sub(d)
                    For i = 0 To campi.Length - 1 Step 2
                        Dim c = Controllo(d, campi(i))
                        If TypeOf c Is RadioButton Then
                            CType(c, RadioButton).Checked = True
+                       ElseIf TypeOf c Is CheckBox Then
+                           CType(c, CheckBox).Checked = campi(i + 1) <> ""
                        Else
                            c.Text = campi(i + 1)
                            GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
@@ -151,6 +159,22 @@ Public Class Oscill22Tests
         Assert.Equal(5, Definizioni.nAcc)
         Assert.Equal({"REC-1", "REC-2", "REC-3", "REC-4", "REC-5"}, Enumerable.Range(1, 5).Select(Function(i) Definizioni.Accel(i).Commento).OrderBy(Function(s) s))
         Assert.True(F.FragMnu.Enabled)
+        ' senza il sito nel formato nessuna riga dà il sito
+        Apri(F.CartellaAccMnu, Scegli(Path.Combine(Cartella, "REC-1.txt")), Compila("TitoloChk", ""))
+        Assert.All(Enumerable.Range(1, 5), Sub(i) Assert.Equal("", Definizioni.Accel(i).Commento))
+    End Sub
+
+    <Fact>
+    Public Sub CancellingTheFolderFormatKeepsTheRecordsAndTheChart()
+        LeggiCartella(2)
+        F.RispostaLMnu.PerformClick()
+        Disegna()
+        Accelerogramma("REC-3", 2, 0.9)
+        Apri(F.CartellaAccMnu, Scegli(Path.Combine(Cartella, "REC-1.txt")), Premi("Annulla"))
+        Assert.Equal(2, Definizioni.nAcc)
+        Assert.Equal(201, Definizioni.Accel(2).nCop)
+        Disegna()
+        Assert.StartsWith("REC-", F.DiagrammaChr.Titles("Titolo").Text)
     End Sub
 
     ' ------------------------------------------------------------------ risposta
@@ -216,6 +240,20 @@ Public Class Oscill22Tests
         Assert.True(t.ForRMax > t.Fy * 1.001)
         Assert.NotEqual(r.SpoMax, t.SpoMax, 3)
         Assert.Equal(3, Definizioni.Legame.TipoLegame)
+    End Sub
+
+    <Fact>
+    Public Sub DampingThatFollowsTheStiffnessStartsFromRest()
+        ' suolo fermo per 0.1 s: il primo passo non ha incremento di spostamento
+        Apri(F.LeggiAccMnu, Scegli(Accelerogramma("QUIETE", 2, 0.5, 10)), Premi("Ok"))
+        F.RispostaLMnu.PerformClick()
+        Dim fisso = Definizioni.RispOsc(1)
+        ' per il legame lineare la rigidezza del passo è kEl: lo smorzamento resta quello fisso
+        Apri(F.DatiOscillMnu, Compila("smorzChk", ""))
+        F.RispostaLMnu.PerformClick()
+        Dim r = Definizioni.RispOsc(1)
+        Assert.Equal(fisso.Spo(fisso.nVal), r.Spo(r.nVal), 6)
+        Assert.Equal(fisso.SpoMax, r.SpoMax, 6)
     End Sub
 
     <Fact>
@@ -288,6 +326,23 @@ Public Class Oscill22Tests
         Assert.Equal(NumFormat("P(spo > #.### m)", s.SpoLim * 2), F.DiagrammaChr.ChartAreas(0).AxisY.Title)
     End Sub
 
+    <Fact>
+    Public Sub IdenticalRecordsGiveTheirValueAsEveryFractileAndAStepFragility()
+        For i = 1 To 5
+            Accelerogramma("REC-" & i, 2, 0.5)
+        Next
+        Apri(F.CartellaAccMnu, Scegli(Path.Combine(Cartella, "REC-1.txt")), Premi("Ok"))
+        Apri(F.FragMnu, Compila("fyTxt", "300"))
+        Dim s = Definizioni.RispStat
+        For i = 1 To 100
+            Dim spo = Definizioni.RispMax(1).Spo(i)
+            Assert.Equal(spo, s.Spo16(i), 7)
+            Assert.Equal(spo, s.Spo84(i), 7)
+            Assert.Equal(If(spo > s.SpoLim, 1.0, 0.0), s.Frag(i))
+        Next
+        Disegna()
+    End Sub
+
     ' ------------------------------------------------------------------ spettri
 
     ''' <summary>Periodi 0.2, 0.4, 0.6 e 1.0 s, definiti dall'utente.</summary>
@@ -320,12 +375,15 @@ Public Class Oscill22Tests
     Public Sub PresetPeriodsAreConfirmedAndUsed()
         LeggiCartella(1)
         ' Ok fuori dal timer del Risponditore, che così chiude il messaggio di un rifiuto; poi via il dialogo
+        ' con Tmax sotto i 3 s di partenza le bande del preset seguono Tmax
         Apri(F.PeriodiSpettroMnu, Sub(d) d.BeginInvoke(Sub()
-                                                          Compila("AutoBtn2", "")(d)
+                                                          Compila("AutoBtn2", "", "TmaxTxt", "1")(d)
                                                           d.Close()
                                                       End Sub))
         F.SpettroElMnu.PerformClick()
-        Assert.Equal(0.02, Definizioni.SpettroRisp(1).T(1), 9)      ' 2 x il passo 0.01 del secondo preset
+        Dim sp = Definizioni.SpettroRisp(1)
+        Assert.Equal(0.02, sp.T(1), 9)      ' 2 x il passo 0.01 del secondo preset
+        Assert.Equal(1.0, sp.T(sp.nT), 9)
     End Sub
 
     <Fact>
