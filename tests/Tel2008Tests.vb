@@ -352,12 +352,12 @@ Public Class Tel2008ProcessiTests
     <Fact>
     Public Sub EseguiEChiudiCalcolaIlFileDatoEScriveLaRelazioneAccanto()
         Dim dati = CartellaTemporanea()
-        Dim fi = Path.Combine(dati, "telaio.inp")
-        File.WriteAllText(fi, "TELGEN 5.1/Mensola/2,1,0/1,1/0,0,111/0,3,000/30000,0.2/R,0.3,0.3,1/T,1,2,1/1,0/2,10,0,0/".Replace("/", vbLf))
-        Dim p = AvviaProgramma(Eseguibile("006_Tel2008", "Tel2008.exe"), CartellaTemporanea(), "/E ""/INP=" & fi & """")
+        File.WriteAllText(Path.Combine(dati, "telaio.inp"), "TELGEN 5.1/Mensola/2,1,0/1,1/0,0,111/0,3,000/30000,0.2/R,0.3,0.3,1/T,1,2,1/1,0/2,10,0,0/".Replace("/", vbLf))
+        ' A name with no folder is taken in the working folder, for the report and for the tables.
+        Dim p = AvviaProgramma(Eseguibile("006_Tel2008", "Tel2008.exe"), dati, "/E /INP=telaio.inp")
         Try
             Assert.True(p.WaitForExit(60000))
-            Assert.Contains(File.ReadAllLines(Path.Combine(dati, "telaio.out")), Function(r) r.Contains(fi))
+            Assert.Contains(File.ReadAllLines(Path.Combine(dati, "telaio.out")), Function(r) r.Contains("telaio.inp"))
             Assert.True(File.Exists(Path.Combine(dati, "telaio.SPN")))
         Finally
             Chiudi(p)

@@ -149,7 +149,7 @@ Public Class FormBase
             Dim Percorso As String
             ' Tables go next to the input file, named after it with the table code as extension.
             ' The separator is added here to the folder returned by PercorsoFile.
-            Percorso = PercorsoFile(Info.FI) & IO.Path.DirectorySeparatorChar
+            Percorso = PercorsoFile(IO.Path.GetFullPath(Info.FI)) & IO.Path.DirectorySeparatorChar
             ' An empty table writes no file, so a file of the same name left by an earlier run
             ' stays as it was.
             If TxtAST.NumRighe > 0 Then SalvaOutput(TxtAST, Percorso & NomeFileSenzaEst(Info.FI) & ".AST")
@@ -342,7 +342,7 @@ Public Class FormBase
             Next z
         End If
 
-        Percorso = PercorsoFile(Info.FI) & IO.Path.DirectorySeparatorChar
+        Percorso = PercorsoFile(IO.Path.GetFullPath(Info.FI)) & IO.Path.DirectorySeparatorChar
         If TxtAST.NumRighe > 0 Then SalvaOutput(TxtAST, Percorso & NomeFileSenzaEst(Info.FI) & ".AST")
         If TxtPIL.NumRighe > 0 Then SalvaOutput(TxtPIL, Percorso & NomeFileSenzaEst(Info.FI) & ".PIL")
         If TxtRIG.NumRighe > 0 Then SalvaOutput(TxtRIG, Percorso & NomeFileSenzaEst(Info.FI) & ".RIG")
