@@ -64,7 +64,7 @@ Module Solutore
         Dim qx As Double, qy As Double, fi As Double, wp As Double, kb(4, 4) As Double
         Dim k0(6, 6) As Double, f(6) As Double, T(6, 6) As Double
         Dim ib() As Integer = {0, 2, 3, 5, 6}
-        Dim m As Integer, n As Integer, h As Integer, r As Integer
+        Dim m As Integer, n As Integer
         L = Math.Sqrt((X(Estr(j, 2)) - X(Estr(j, 1))) ^ 2 + (Y(Estr(j, 2)) - Y(Estr(j, 1))) ^ 2)
         c = (X(Estr(j, 2)) - X(Estr(j, 1))) / L
         s = (Y(Estr(j, 2)) - Y(Estr(j, 1))) / L
@@ -106,19 +106,7 @@ Module Solutore
         ' tratti rigidi: v estremo deformabile = v nodo +/- l * rotazione nodo
         For m = 1 To 6 : T(m, m) = 1 : Next m
         T(2, 3) = l1 : T(5, 6) = -l2
-        ReDim KL(6, 6), F0(6)
-        For m = 1 To 6
-            For n = 1 To 6
-                For h = 1 To 6
-                    For r = 1 To 6
-                        KL(m, n) = KL(m, n) + T(h, m) * k0(h, r) * T(r, n)
-                    Next r
-                Next h
-            Next n
-            For h = 1 To 6
-                F0(m) = F0(m) + T(h, m) * f(h)
-            Next h
-        Next m
+        Trasforma(T, k0, f, KL, F0)
         ' carico e suolo sotto i tratti rigidi
         F0(1) = F0(1) - qx * l1 : F0(2) = F0(2) - qy * l1 : F0(3) = F0(3) - qy * l1 ^ 2 / 2
         F0(4) = F0(4) - qx * l2 : F0(5) = F0(5) - qy * l2 : F0(6) = F0(6) + qy * l2 ^ 2 / 2
@@ -214,21 +202,28 @@ Module Solutore
     ''' <summary>Rigidezza (KG) e forze d'incastro (FG) dell'asta j nel riferimento globale.</summary>
     Private Sub RigAstaGlobale(ByVal j As Integer, ByVal Taglio As Boolean, ByRef X() As Double, ByRef Y() As Double, ByRef TA() As String, ByRef Estr(,) As Integer, ByRef NT() As Integer, ByRef TrRig(,) As Double, ByRef A() As Double, ByRef AT() As Double, ByRef I() As Double, ByRef E() As Double, ByRef G() As Double, ByRef K() As Double, ByRef B() As Double, ByRef P(,) As Double, ByRef KG(,) As Double, ByRef FG() As Double, ByRef R(,) As Double)
         Dim KL(,) As Double, F0() As Double, c As Double, s As Double
-        Dim m As Integer, n As Integer, h As Integer, r2 As Integer
+        Dim m As Integer
         RigAsta(j, Taglio, X, Y, TA, Estr, NT, TrRig, A, AT, I, E, G, K, B, P, KL, F0, c, s)
-        ReDim R(6, 6), KG(6, 6), FG(6)
+        ReDim R(6, 6)
         For m = 0 To 3 Step 3
             R(m + 1, m + 1) = c : R(m + 1, m + 2) = s
             R(m + 2, m + 1) = -s : R(m + 2, m + 2) = c : R(m + 3, m + 3) = 1
         Next m
+        Trasforma(R, KL, F0, KG, FG)
+    End Sub
+
+    ''' <summary>Cambio di riferimento di un'asta: KOut = A' K A e fOut = A' f (matrici 6x6).</summary>
+    Private Sub Trasforma(ByRef A(,) As Double, ByRef K(,) As Double, ByRef f() As Double, ByRef KOut(,) As Double, ByRef fOut() As Double)
+        Dim m As Integer, n As Integer, h As Integer, r As Integer
+        ReDim KOut(6, 6), fOut(6)
         For m = 1 To 6
             For n = 1 To 6
                 For h = 1 To 6
-                    For r2 = 1 To 6
-                        KG(m, n) = KG(m, n) + R(h, m) * KL(h, r2) * R(r2, n)
-                    Next r2
+                    For r = 1 To 6
+                        KOut(m, n) = KOut(m, n) + A(h, m) * K(h, r) * A(r, n)
+                    Next r
                 Next h
-                FG(m) = FG(m) + R(n, m) * F0(n)
+                fOut(m) = fOut(m) + A(n, m) * f(n)
             Next n
         Next m
     End Sub
