@@ -118,13 +118,13 @@ Module Main
                 ' Case b fills rows nEleCls+1 to nEleCls+nAlfa, that is 101 to 150. The arrays are
                 ' filled to the end only because nEleCls + nAlfa equals nPun.
                 ipun1 = ipun + nEleCls
-                ' yF is the strain at the lower edge. It rises from EpsC2/50 to EpsC2, and the
-                ' divisor 50 must match nAlfa for the last step to reach EpsC2. With Chi and Eps_G
+                ' yF is the strain at the lower edge. It rises from EpsC2/nAlfa to EpsC2, reached
+                ' at the last step. With Chi and Eps_G
                 ' below, the strain at y = Xu/14 stays at EpsC2 and the top edge gets EpsC2 +
                 ' 0.75*(EpsC2 - yF). Example: yF = 0.001 gives 0.00275 on top and 0.001 at the
                 ' bottom. As yF tends to 0 this becomes 0.0035 and 0, the last state of case a, so
                 ' the two cases join.
-                yF = EpsC2 * ipun / 50
+                yF = EpsC2 * ipun / nAlfa
                 Chi = 1.75 * (EpsC2 - yF) / Xu
                 Eps_G = EpsC2 - Chi * Xu / 14
                 Call MN_Acc(Eps_G, Chi, nBarre, Arm, fyd, Cx(alfa, ipun1), Cxy(alfa, ipun1), Cz(alfa, ipun1))
