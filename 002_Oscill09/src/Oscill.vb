@@ -28,7 +28,7 @@ Module Oscill
         Dim nMax As Single
         Dim deltad As Double
         Dim amax As Double
-        Dim popping As Int16
+        Dim tMs As Int16
 
         Dim Job As Int16 = SpettroEP
         Dim wb As Single = 1, xi As Single = 0.05, fy As Single = 32264.0, mu As Single = 2.0
@@ -105,7 +105,7 @@ Module Oscill
             Case SpettroElast
                 Comp = Elastico
                 e = 0
-                popping = 10
+                tMs = 10
 
                 amax = PGA(nStep, ug)
                 F = FreeFile()
@@ -118,19 +118,19 @@ Module Oscill
                 Do
                     e = e + 1
 
-                    ' popping is the period in milliseconds: 20..600 by 10, then by 25 to 1000, by
+                    ' tMs is the period in milliseconds: 20..600 by 10, then by 25 to 1000, by
                     ' 50 to 2000 and by 100 to 3000. That gives 105 periods, within Sup(120).
                     ' Every grid lands exactly on 3000, which the exit test needs.
-                    If popping < 600 Then
-                        popping += 10
-                    ElseIf popping < 1000 Then
-                        popping += 25
-                    ElseIf popping < 2000 Then
-                        popping += 50
+                    If tMs < 600 Then
+                        tMs += 10
+                    ElseIf tMs < 1000 Then
+                        tMs += 25
+                    ElseIf tMs < 2000 Then
+                        tMs += 50
                     Else
-                        popping += 100
+                        tMs += 100
                     End If
-                    wb = popping / 1000
+                    wb = tMs / 1000
 
                     smorz = xi * 4 * PI / wb * mas
                     kvs = System.Math.Pow(2 * PI / wb, 2) * mas
@@ -145,13 +145,13 @@ Module Oscill
                     Spa(e) = PGA(nStep, Spa1)
 
                     WriteLine(F, wb, Sup(e), Svp(e), Spa(e))
-                Loop Until popping = 3000
+                Loop Until tMs = 3000
 
                 FileClose(F)
 
             Case SpettroEP
                 e = 0
-                popping = 10
+                tMs = 10
 
                 amax = PGA(nStep, ug)
                 F = FreeFile()
@@ -161,16 +161,16 @@ Module Oscill
 
                 Do
                     e = e + 1
-                    If popping < 600 Then
-                        popping += 10
-                    ElseIf popping < 1000 Then
-                        popping += 25
-                    ElseIf popping < 2000 Then
-                        popping += 50
+                    If tMs < 600 Then
+                        tMs += 10
+                    ElseIf tMs < 1000 Then
+                        tMs += 25
+                    ElseIf tMs < 2000 Then
+                        tMs += 50
                     Else
-                        popping += 100
+                        tMs += 100
                     End If
-                    wb = popping / 1000
+                    wb = tMs / 1000
                     smorz = xi * 4 * PI / wb * mas
 
                     kvs = System.Math.Pow(2 * PI / wb, 2) * mas
@@ -217,7 +217,7 @@ Module Oscill
                     Svp(e) = PGA(nStep, ug1)
                     Spa(e) = PGA(nStep, Spa1)
                     WriteLine(F, wb, Sup(e), Svp(e), Spa(e), Nres)
-                Loop Until popping = 3000
+                Loop Until tMs = 3000
 
                 FileClose(F)
         End Select
