@@ -241,7 +241,7 @@ errorino:
         'in output u() spostamenti relativi al suolo, u1() velocità, u2() accelerazioni, fs() forze di richiamo
         Const beta As Single = 1 / 6, gamma As Single = 1 / 2
         Dim Pos As Boolean
-        Dim i As Int16, p2 As Int16
+        Dim i As Int16
         Dim um As Single, u1m As Single, u2m As Single, fsm As Single
         Dim up As Single, u1p As Single, u2p As Single, fsp As Single
         Dim a As Double, b As Double
@@ -272,13 +272,9 @@ errorino:
             fs(i) = fsm
             Pos = True
             If Pos Then
-                ' Comp is an Object, while Analisi_Passo_1 takes the flag ByRef as Int16, so it
-                ' goes through p2 and is copied back.
-                p2 = Comp
 
-                Analisi_Passo_1(m, c, k, p2, fy, beta, gamma, a, b, dt, u2g(i), um, u1m, u2m, fsm, u2g(i + 1), up, u1p, u2p, fsp)
+                Analisi_Passo_1(m, c, k, Comp, fy, beta, gamma, a, b, dt, u2g(i), um, u1m, u2m, fsm, u2g(i + 1), up, u1p, u2p, fsp)
 
-                Comp = p2
             Else
                 Analisi_Passo_2(m, c, k, Comp, fy, beta, gamma, dt, u2g(i), um, u1m, u2m, fsm, u2g(i + 1), up, u1p, u2p, fsp)
 
