@@ -50,7 +50,7 @@ Friend Class frmOscill
 		
 		
 3000:	QEL_delta = 4
-		xi = 5.00000007450581E-02
+		xi = 0.05
 		Mass = 257.49
 		z = 0
 		t = 10
