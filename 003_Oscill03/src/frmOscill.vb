@@ -76,8 +76,8 @@ Friend Class frmOscill
 		
 		TGPT = t / 1000
 		
-		DM = xi * 4 * 3.141592654# / TGPT * Mass
-		DKDS = (6.283185308# / TGPT) ^ 2 * Mass
+		DM = xi * 4 * PI / TGPT * Mass
+		DKDS = (2 * PI / TGPT) ^ 2 * Mass
 		
 		DISTGS1 = PGA(NU, SW)
 		'ANALISI LINEARE
