@@ -109,17 +109,17 @@ Friend Class frmOscill
 			Pu = dS / DKDS
 			' Stops at the first strength whose peak displacement is below QEL_delta times yield
 			' displacement dS/DKDS.
-			If Pwg < QEL_delta * (Pu) Then GoTo 8600
+			If Pwg < QEL_delta * Pu Then GoTo 8600
 		Next Dknij
 8600:	For i = 1 To NU
 			AU2_tot(i) = AU2_t(i) + SW(i)
 		Next i
-		SAMV1((z)) = PGA(NU, U2)
-		SADV1((z)) = PGA(NU, U2P)
-		SAAV1((z)) = PGA(NU, AU2_tot)
+		SAMV1(z) = PGA(NU, U2)
+		SADV1(z) = PGA(NU, U2P)
+		SAAV1(z) = PGA(NU, AU2_tot)
 		
 		'We build a file of data structure we print the output on file
-		PrintLine(G, TGPT, SAMV1((z)), SADV1((z)), SAAV1((z)), Dknij)
+		PrintLine(G, TGPT, SAMV1(z), SADV1(z), SAAV1(z), Dknij)
 		
 		
 		' t must land exactly on 3000 or the loop never ends; with these steps it does, after 105
