@@ -28,7 +28,7 @@ Module Oscill
         Dim nMax As Single
         Dim deltad As Double
         Dim amax As Double
-        Dim popping As Int16
+        Dim tMs As Int16
 
         Dim Job As Int16 = SpettroEP
         Dim wb As Single = 1, xi As Single = 0.05, fy As Single = 32264.0, mu As Single = 2.0
@@ -105,7 +105,7 @@ Module Oscill
             Case SpettroElast
                 Comp = Elastico
                 e = 0
-                popping = 10
+                tMs = 10
 
                 amax = PGA(nStep, ug)
                 F = FreeFile()
@@ -118,19 +118,19 @@ Module Oscill
                 Do
                     e = e + 1
 
-                    ' popping is the period in milliseconds: 20..600 by 10, then by 25 to 1000, by
+                    ' tMs is the period in milliseconds: 20..600 by 10, then by 25 to 1000, by
                     ' 50 to 2000 and by 100 to 3000. That gives 105 periods, within Sup(120).
                     ' Every grid lands exactly on 3000, which the exit test needs.
-                    If popping < 600 Then
-                        popping += 10
-                    ElseIf popping < 1000 Then
-                        popping += 25
-                    ElseIf popping < 2000 Then
-                        popping += 50
+                    If tMs < 600 Then
+                        tMs += 10
+                    ElseIf tMs < 1000 Then
+                        tMs += 25
+                    ElseIf tMs < 2000 Then
+                        tMs += 50
                     Else
-                        popping += 100
+                        tMs += 100
                     End If
-                    wb = popping / 1000
+                    wb = tMs / 1000
 
                     smorz = xi * 4 * PI / wb * mas
                     kvs = System.Math.Pow(2 * PI / wb, 2) * mas
@@ -145,13 +145,13 @@ Module Oscill
                     Spa(e) = PGA(nStep, Spa1)
 
                     WriteLine(F, wb, Sup(e), Svp(e), Spa(e))
-                Loop Until popping = 3000
+                Loop Until tMs = 3000
 
                 FileClose(F)
 
             Case SpettroEP
                 e = 0
-                popping = 10
+                tMs = 10
 
                 amax = PGA(nStep, ug)
                 F = FreeFile()
@@ -161,16 +161,16 @@ Module Oscill
 
                 Do
                     e = e + 1
-                    If popping < 600 Then
-                        popping += 10
-                    ElseIf popping < 1000 Then
-                        popping += 25
-                    ElseIf popping < 2000 Then
-                        popping += 50
+                    If tMs < 600 Then
+                        tMs += 10
+                    ElseIf tMs < 1000 Then
+                        tMs += 25
+                    ElseIf tMs < 2000 Then
+                        tMs += 50
                     Else
-                        popping += 100
+                        tMs += 100
                     End If
-                    wb = popping / 1000
+                    wb = tMs / 1000
                     smorz = xi * 4 * PI / wb * mas
 
                     kvs = System.Math.Pow(2 * PI / wb, 2) * mas
@@ -217,7 +217,7 @@ Module Oscill
                     Svp(e) = PGA(nStep, ug1)
                     Spa(e) = PGA(nStep, Spa1)
                     WriteLine(F, wb, Sup(e), Svp(e), Spa(e), Nres)
-                Loop Until popping = 3000
+                Loop Until tMs = 3000
 
                 FileClose(F)
         End Select
@@ -241,7 +241,7 @@ errorino:
         'in output u() spostamenti relativi al suolo, u1() velocità, u2() accelerazioni, fs() forze di richiamo
         Const beta As Single = 1 / 6, gamma As Single = 1 / 2
         Dim Pos As Boolean
-        Dim i As Int16, p2 As Int16
+        Dim i As Int16
         Dim um As Single, u1m As Single, u2m As Single, fsm As Single
         Dim up As Single, u1p As Single, u2p As Single, fsp As Single
         Dim a As Double, b As Double
@@ -272,13 +272,9 @@ errorino:
             fs(i) = fsm
             Pos = True
             If Pos Then
-                ' Comp is an Object, while Analisi_Passo_1 takes the flag ByRef as Int16, so it
-                ' goes through p2 and is copied back.
-                p2 = Comp
 
-                Analisi_Passo_1(m, c, k, p2, fy, beta, gamma, a, b, dt, u2g(i), um, u1m, u2m, fsm, u2g(i + 1), up, u1p, u2p, fsp)
+                Analisi_Passo_1(m, c, k, Comp, fy, beta, gamma, a, b, dt, u2g(i), um, u1m, u2m, fsm, u2g(i + 1), up, u1p, u2p, fsp)
 
-                Comp = p2
             Else
                 Analisi_Passo_2(m, c, k, Comp, fy, beta, gamma, dt, u2g(i), um, u1m, u2m, fsm, u2g(i + 1), up, u1p, u2p, fsp)
 
