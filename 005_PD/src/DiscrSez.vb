@@ -91,7 +91,7 @@ Module DiscrSez
             ArmG.yB(BarraCorr) = Copriferro
             ArmG.fi(BarraCorr) = ArmR.DbSpiSup
             ' Bar area is π·fi²/4, e.g. fi 16 gives about 201.1 in the squared length unit.
-            ArmG.A(BarraCorr) = 3.141592654 * CDbl(ArmG.fi(BarraCorr)) ^ 2 / 4
+            ArmG.A(BarraCorr) = PI * CDbl(ArmG.fi(BarraCorr)) ^ 2 / 4
         Next i
 
         '   ARMATURA SPIGOLI INFERIORI
@@ -101,7 +101,7 @@ Module DiscrSez
             ArmG.xB(BarraCorr) = Copriferro + (i - 1) * Dx
             ArmG.yB(BarraCorr) = SezR.H - Copriferro
             ArmG.fi(BarraCorr) = ArmR.DbSpiInf
-            ArmG.A(BarraCorr) = 3.141592654 * CDbl(ArmG.fi(BarraCorr)) ^ 2 / 4
+            ArmG.A(BarraCorr) = PI * CDbl(ArmG.fi(BarraCorr)) ^ 2 / 4
         Next i
 
         'ARMATURA SUPERIORE
@@ -115,7 +115,7 @@ Module DiscrSez
                 ArmG.xB(BarraCorr) = Copriferro + i * Dx
                 ArmG.yB(BarraCorr) = Copriferro
                 ArmG.fi(BarraCorr) = ArmR.DbSup
-                ArmG.A(BarraCorr) = 3.141592654 * CDbl(ArmG.fi(BarraCorr)) ^ 2 / 4
+                ArmG.A(BarraCorr) = PI * CDbl(ArmG.fi(BarraCorr)) ^ 2 / 4
             Next i
         End If
 
@@ -127,7 +127,7 @@ Module DiscrSez
                 ArmG.xB(BarraCorr) = Copriferro + i * Dx
                 ArmG.yB(BarraCorr) = SezR.H - Copriferro
                 ArmG.fi(BarraCorr) = ArmR.DbInf
-                ArmG.A(BarraCorr) = 3.141592654 * CDbl(ArmG.fi(BarraCorr)) ^ 2 / 4
+                ArmG.A(BarraCorr) = PI * CDbl(ArmG.fi(BarraCorr)) ^ 2 / 4
             Next i
         End If
 
@@ -141,13 +141,13 @@ Module DiscrSez
                 ArmG.xB(BarraCorr) = Copriferro
                 ArmG.yB(BarraCorr) = Copriferro + i * Dx
                 ArmG.fi(BarraCorr) = ArmR.DbPar
-                ArmG.A(BarraCorr) = 3.141592654 * CDbl(ArmG.fi(BarraCorr)) ^ 2 / 4
+                ArmG.A(BarraCorr) = PI * CDbl(ArmG.fi(BarraCorr)) ^ 2 / 4
                 ' The right-side twin of each side bar is stored NbPar places later, at the same
                 ' height.
                 ArmG.xB(BarraCorr + ArmR.NbPar) = SezR.B - Copriferro
                 ArmG.yB(BarraCorr + ArmR.NbPar) = ArmG.yB(BarraCorr)
                 ArmG.fi(BarraCorr + ArmR.NbPar) = ArmR.DbPar
-                ArmG.A(BarraCorr + ArmR.NbPar) = 3.141592654 * CDbl(ArmG.fi(BarraCorr)) ^ 2 / 4
+                ArmG.A(BarraCorr + ArmR.NbPar) = PI * CDbl(ArmG.fi(BarraCorr)) ^ 2 / 4
 
             Next i
         End If
@@ -220,7 +220,7 @@ Module DiscrSez
 
         '   ARMATURA SPIGOLI SUPERIORI
         Dx = Sez.B - 2 * Copriferro
-        Ai = 3.141592654 * Arm.DbSpiSup ^ 2 / 4
+        Ai = PI * Arm.DbSpiSup ^ 2 / 4
         For i = 1 To 2
             BarraCorr = i
             EleS(BarraCorr).xG = Copriferro + (i - 1) * Dx
@@ -231,7 +231,7 @@ Module DiscrSez
 
         '   ARMATURA SPIGOLI INFERIORI
         Dx = Sez.B - 2 * Copriferro
-        Ai = 3.141592654 * Arm.DbSpiInf ^ 2 / 4
+        Ai = PI * Arm.DbSpiInf ^ 2 / 4
         For i = 1 To 2
             BarraCorr = i + 2
             EleS(BarraCorr).xG = Copriferro + (i - 1) * Dx
@@ -244,7 +244,7 @@ Module DiscrSez
         'ARMATURA SUPERIORE
         If Arm.NbSup > 0 Then
             Dx = (Sez.B - 2 * Copriferro) / (Arm.NbSup + 1)
-            Ai = 3.141592654 * Arm.DbSup ^ 2 / 4
+            Ai = PI * Arm.DbSup ^ 2 / 4
             For i = 1 To Arm.NbSup
                 BarraCorr = i + 4
                 EleS(BarraCorr).xG = Copriferro + i * Dx
@@ -257,7 +257,7 @@ Module DiscrSez
         'ARMATURA INFERIORE
         If Arm.NbInf > 0 Then
             Dx = (Sez.B - 2 * Copriferro) / (Arm.NbInf + 1)
-            Ai = 3.141592654 * Arm.DbInf ^ 2 / 4
+            Ai = PI * Arm.DbInf ^ 2 / 4
             For i = 1 To Arm.NbInf
                 BarraCorr = i + 4 + Arm.NbSup
                 EleS(BarraCorr).xG = Copriferro + i * Dx
@@ -271,7 +271,7 @@ Module DiscrSez
         'ARMATURA PARETI
         If Arm.NbPar > 0 Then
             Dx = (Sez.H - 2 * Copriferro) / (Arm.NbPar + 1)
-            Ai = 3.141592654 * Arm.DbPar ^ 2 / 4
+            Ai = PI * Arm.DbPar ^ 2 / 4
             For i = 1 To Arm.NbPar
                 BarraCorr = i + 4 + Arm.NbSup + Arm.NbInf
                 EleS(BarraCorr).xG = Copriferro
