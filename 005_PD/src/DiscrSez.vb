@@ -915,7 +915,7 @@ Module DiscrSez
         '-< *)CoeffM                          Steepness of the line
         '-< *)CoeffN                          Order of origin of the line
         If xB = xA Then
-            CoeffM = 1.0E+20
+            CoeffM = Infinito
             CoeffN = xA
         Else
             CoeffM = (yB - yA) / (xB - xA)
@@ -1304,8 +1304,8 @@ Module DiscrSez
         ' x1 > x2 on return means no side strictly straddles y. A y equal to a vertex height does
         ' not count. With a non-convex contour only the outermost crossings are kept. xP and yP
         ' run from 0 to nLati, with the last point closing the contour.
-        x1 = 1.0E+20
-        x2 = -1.0E+20
+        x1 = Infinito
+        x2 = -Infinito
 
         For Cr = 0 To nLati - 1
             If y > Math.Min(yP(Cr), yP(Cr + 1)) And y < Math.Max(yP(Cr), yP(Cr + 1)) Then
@@ -1318,7 +1318,7 @@ Module DiscrSez
                         xx = (y - n) / m
                     End If
                 Else
-                    xx = 1.0E+20
+                    xx = Infinito
                 End If
                 x1 = Math.Min(x1, xx)
                 x2 = Math.Max(x2, xx)

@@ -391,8 +391,8 @@ Module Dominio
         Else
             ' A vertical edge is encoded so that (y-n)/m = xA + y/1e20, which is xA to Single
             ' precision.
-            CoeffM = 10 ^ 20!
-            CoeffN = -(10 ^ 20!) * xA
+            CoeffM = Infinito
+            CoeffN = -Infinito * xA
         End If
 
     End Sub
@@ -412,8 +412,8 @@ Module Dominio
         Dim xx As Single
         Dim m, n As Single
         '
-        x1 = 1.0E+20
-        x2 = -1.0E+20
+        x1 = Infinito
+        x2 = -Infinito
         For i = 0 To nLati - 1
             ' determina solo i segmnenti che hanno un estremo dentro la y assegnata
             If (y > Math.Min(yP(i), yP(i + 1))) And (y < Math.Max(yP(i), yP(i + 1))) Then
@@ -423,7 +423,7 @@ Module Dominio
                 If m <> 0 Then ' lato non parallelo a y=costante
                     xx = (y - n) / m
                 Else ' lato parallelo a y=costante
-                    xx = 1.0E+20
+                    xx = Infinito
                 End If
                 x1 = Math.Min(x1, xx)
                 x2 = Math.Max(x2, xx)
