@@ -91,7 +91,7 @@ Module DiscrSez
             ArmG.yB(BarraCorr) = Copriferro
             ArmG.fi(BarraCorr) = ArmR.DbSpiSup
             ' Bar area is π·fi²/4, e.g. fi 16 gives about 201.1 in the squared length unit.
-            ArmG.A(BarraCorr) = PI * CDbl(ArmG.fi(BarraCorr)) ^ 2 / 4
+            ArmG.A(BarraCorr) = PI * ArmG.fi(BarraCorr) ^ 2 / 4
         Next i
 
         '   ARMATURA SPIGOLI INFERIORI
@@ -101,7 +101,7 @@ Module DiscrSez
             ArmG.xB(BarraCorr) = Copriferro + (i - 1) * Dx
             ArmG.yB(BarraCorr) = SezR.H - Copriferro
             ArmG.fi(BarraCorr) = ArmR.DbSpiInf
-            ArmG.A(BarraCorr) = PI * CDbl(ArmG.fi(BarraCorr)) ^ 2 / 4
+            ArmG.A(BarraCorr) = PI * ArmG.fi(BarraCorr) ^ 2 / 4
         Next i
 
         'ARMATURA SUPERIORE
@@ -115,7 +115,7 @@ Module DiscrSez
                 ArmG.xB(BarraCorr) = Copriferro + i * Dx
                 ArmG.yB(BarraCorr) = Copriferro
                 ArmG.fi(BarraCorr) = ArmR.DbSup
-                ArmG.A(BarraCorr) = PI * CDbl(ArmG.fi(BarraCorr)) ^ 2 / 4
+                ArmG.A(BarraCorr) = PI * ArmG.fi(BarraCorr) ^ 2 / 4
             Next i
         End If
 
@@ -127,7 +127,7 @@ Module DiscrSez
                 ArmG.xB(BarraCorr) = Copriferro + i * Dx
                 ArmG.yB(BarraCorr) = SezR.H - Copriferro
                 ArmG.fi(BarraCorr) = ArmR.DbInf
-                ArmG.A(BarraCorr) = PI * CDbl(ArmG.fi(BarraCorr)) ^ 2 / 4
+                ArmG.A(BarraCorr) = PI * ArmG.fi(BarraCorr) ^ 2 / 4
             Next i
         End If
 
@@ -141,13 +141,13 @@ Module DiscrSez
                 ArmG.xB(BarraCorr) = Copriferro
                 ArmG.yB(BarraCorr) = Copriferro + i * Dx
                 ArmG.fi(BarraCorr) = ArmR.DbPar
-                ArmG.A(BarraCorr) = PI * CDbl(ArmG.fi(BarraCorr)) ^ 2 / 4
+                ArmG.A(BarraCorr) = PI * ArmG.fi(BarraCorr) ^ 2 / 4
                 ' The right-side twin of each side bar is stored NbPar places later, at the same
                 ' height.
                 ArmG.xB(BarraCorr + ArmR.NbPar) = SezR.B - Copriferro
                 ArmG.yB(BarraCorr + ArmR.NbPar) = ArmG.yB(BarraCorr)
                 ArmG.fi(BarraCorr + ArmR.NbPar) = ArmR.DbPar
-                ArmG.A(BarraCorr + ArmR.NbPar) = PI * CDbl(ArmG.fi(BarraCorr)) ^ 2 / 4
+                ArmG.A(BarraCorr + ArmR.NbPar) = PI * ArmG.fi(BarraCorr) ^ 2 / 4
 
             Next i
         End If
@@ -981,8 +981,8 @@ Module DiscrSez
             ' counterclockwise rectangle corner (0,0) with neighbours (0,H) and (B,0), alfa is
             ' 45°, dxy is c·√2 and the new vertex is (c, c).
             dxy = c / Math.Sin(tht)
-            SezC.xP(i) = CSng(SezNC.xP(i) + dxy * Math.Cos(alfa))
-            SezC.yP(i) = CSng(SezNC.yP(i) + dxy * Math.Sin(alfa))
+            SezC.xP(i) = SezNC.xP(i) + dxy * Math.Cos(alfa)
+            SezC.yP(i) = SezNC.yP(i) + dxy * Math.Sin(alfa)
 
         Next i
         Return SezC
@@ -1156,7 +1156,7 @@ Module DiscrSez
 
         ' Alfa is in degrees, and the result is the point expressed in axes turned
         ' counterclockwise by Alfa. Example: with Alfa 90, (1,0) becomes (0,-1).
-        alfaRad = CSng(Alfa * Math.PI / 180)
+        alfaRad = Alfa * Math.PI / 180
         cosA = Math.Cos(alfaRad)
         ' Only the right angle is snapped. The cosine of the rounded π/2 is not exactly zero, and
         ' the residual would leak x into x1.

@@ -7,9 +7,9 @@ Public Class SezioneRettFrm
     End Sub
 
     Private Sub OkBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkBtn.Click
-        Dim b As Single = CSng(Val(VirgPunt(bTxt.Text)))
-        Dim h As Single = CSng(Val(VirgPunt(hTxt.Text)))
-        Dim c As Single = CSng(Val(VirgPunt(cTxt.Text)))
+        Dim b As Single = Val(VirgPunt(bTxt.Text))
+        Dim h As Single = Val(VirgPunt(hTxt.Text))
+        Dim c As Single = Val(VirgPunt(cTxt.Text))
 
         ' Val yields 0 for text with no leading number, so blank fields are rejected here.
         If b <= 0 Or h <= 0 Or c <= 0 Then
