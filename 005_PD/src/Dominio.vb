@@ -7,7 +7,7 @@ Imports System.Math
 Module Dominio
   Sub CalcolaDominio(ByVal Rett1 As Rettangolo, ByVal Armatura As ArmaturaRettangolo, ByRef DomMMN As DominioResistenzaMMN)
 
-    Dim bSius, hSius, cSius As Short
+    Dim b, h, c As Short
     Dim nBarre As Short
     Dim Arm() As Barra
     Dim EleCls() As StrisciaCls
@@ -37,13 +37,13 @@ Module Dominio
     '
 
     'dati dalla sezione e dall'armatura
-    bSius = Rett1.b
-    hSius = Rett1.h
-    cSius = Rett1.c
+    b = Rett1.b
+    h = Rett1.h
+    c = Rett1.c
     '
     nBarre = 0
     ReDim Arm(nBarre)
-    DefinisciBarre(Armatura, bSius, hSius, cSius, nBarre, Arm)
+    DefinisciBarre(Armatura, b, h, c, nBarre, Arm)
     '
 
     'definisce elementi cls
@@ -60,7 +60,7 @@ Module Dominio
         DefinisciBarreRuotate(alfa, nBarre, Arm)
         '
         'definisce elementi cls ruotati alfa*
-        DefinisciElementiCls(alfa, bSius, hSius, 100, EleCls, hCLs)
+        DefinisciElementiCls(alfa, b, h, 100, EleCls, hCLs)
         '
 
         'trazione pura
@@ -171,16 +171,16 @@ Module Dominio
     Sub SalvaSezioneDominio(ByVal DomMMN As DominioResistenzaMMN, ByVal DomMxMy() As DominioResistenzaMxMy, ByVal Rett1 As Rettangolo, ByVal Armatura As ArmaturaRettangolo, ByVal Fout As String)
 
         Dim NumAngoli, NumPunti As Single
-        Dim bSius, cSius, hSius, k, kk_0, kk_1, kk_2 As Short
+        Dim b, c, h, k, kk_0, kk_1, kk_2 As Short
         Dim N0 As Single
         Dim Testo1 As Testo
         Dim Riga As String
 
         NumAngoli = DomMMN.nAlfa
         NumPunti = DomMMN.nPun
-        bSius = Rett1.b
-        hSius = Rett1.h
-        cSius = Rett1.c
+        b = Rett1.b
+        h = Rett1.h
+        c = Rett1.c
 
         '
         ReDim Testo1.a(0)
@@ -196,7 +196,7 @@ Module Dominio
         AggiungiRiga(Testo1, Riga)
         Riga = "        Dati     sezione"
         AggiungiRiga(Testo1, Riga)
-        Riga = "        b = " & NumFormat("############          mm", bSius) & "        h = " & NumFormat("############          mm", hSius) & "        c = " & NumFormat("############          mm", cSius)
+        Riga = "        b = " & NumFormat("############          mm", b) & "        h = " & NumFormat("############          mm", h) & "        c = " & NumFormat("############          mm", c)
         AggiungiRiga(Testo1, Riga)
         Riga = "        Dati    armatura"
         AggiungiRiga(Testo1, Riga)
