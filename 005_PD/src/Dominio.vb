@@ -13,7 +13,7 @@ Module Dominio
     Dim EleCls() As StrisciaCls
     Dim hCLs As Single
     Dim alfa As Single
-    Dim EpsG0, yN, EpsG, EpsC, Chi As Single
+    Dim x, yN, EpsG, EpsC, Chi As Single
     Dim NumAngoli, NumPunti As Single
     Dim i As Short
     Dim j As Short
@@ -68,10 +68,10 @@ Module Dominio
         '
         'ciclo delle configurazioni con EpsC=EpsCu
         For j = 1 To 100
-            ' EpsG0 is the neutral-axis depth below the top fibre (y1 = hCLs/2), from hCLs/100 to
+            ' x is the neutral-axis depth below the top fibre (y1 = hCLs/2), from hCLs/100 to
             ' hCLs. j starts at 1, so the curvature below never divides by zero.
-            EpsG0 = hCLs * j / 100
-            yN = hCLs / 2 - EpsG0
+            x = hCLs * j / 100
+            yN = hCLs / 2 - x
             ' Puts strain EpsCu on the top fibre. Example: hCLs=500, j=20 gives depth 100, yN=150
             ' and Chi=EpsCu/100.
             Chi = EpsCu / (hCLs / 2 - yN)
