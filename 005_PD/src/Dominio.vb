@@ -7,13 +7,13 @@ Imports System.Math
 Module Dominio
   Sub CalcolaDominio(ByVal Rett1 As Rettangolo, ByVal Armatura As ArmaturaRettangolo, ByRef DomMMN As DominioResistenzaMMN)
 
-    Dim bSius, hSius, cSius As Short
+    Dim b, h, c As Short
     Dim nBarre As Short
     Dim Arm() As Barra
     Dim EleCls() As StrisciaCls
     Dim hCLs As Single
     Dim alfa As Single
-    Dim EpsG0, yN, EpsG, EpsC, Chi As Single
+    Dim x, yN, EpsG, EpsC, Chi As Single
     Dim NumAngoli, NumPunti As Single
     Dim i As Short
     Dim j As Short
@@ -37,13 +37,13 @@ Module Dominio
     '
 
     'dati dalla sezione e dall'armatura
-    bSius = Rett1.b
-    hSius = Rett1.h
-    cSius = Rett1.c
+    b = Rett1.b
+    h = Rett1.h
+    c = Rett1.c
     '
     nBarre = 0
     ReDim Arm(nBarre)
-    DefinisciBarre(Armatura, bSius, hSius, cSius, nBarre, Arm)
+    DefinisciBarre(Armatura, b, h, c, nBarre, Arm)
     '
 
     'definisce elementi cls
@@ -60,7 +60,7 @@ Module Dominio
         DefinisciBarreRuotate(alfa, nBarre, Arm)
         '
         'definisce elementi cls ruotati alfa*
-        DefinisciElementiCls(alfa, bSius, hSius, 100, EleCls, hCLs)
+        DefinisciElementiCls(alfa, b, h, 100, EleCls, hCLs)
         '
 
         'trazione pura
@@ -68,10 +68,10 @@ Module Dominio
         '
         'ciclo delle configurazioni con EpsC=EpsCu
         For j = 1 To 100
-            ' EpsG0 is the neutral-axis depth below the top fibre (y1 = hCLs/2), from hCLs/100 to
+            ' x is the neutral-axis depth below the top fibre (y1 = hCLs/2), from hCLs/100 to
             ' hCLs. j starts at 1, so the curvature below never divides by zero.
-            EpsG0 = hCLs * j / 100
-            yN = hCLs / 2 - EpsG0
+            x = hCLs * j / 100
+            yN = hCLs / 2 - x
             ' Puts strain EpsCu on the top fibre. Example: hCLs=500, j=20 gives depth 100, yN=150
             ' and Chi=EpsCu/100.
             Chi = EpsCu / (hCLs / 2 - yN)
@@ -171,16 +171,16 @@ Module Dominio
     Sub SalvaSezioneDominio(ByVal DomMMN As DominioResistenzaMMN, ByVal DomMxMy() As DominioResistenzaMxMy, ByVal Rett1 As Rettangolo, ByVal Armatura As ArmaturaRettangolo, ByVal Fout As String)
 
         Dim NumAngoli, NumPunti As Single
-        Dim bSius, cSius, hSius, k, kk_0, kk_1, kk_2 As Short
+        Dim b, c, h, k, kk_0, kk_1, kk_2 As Short
         Dim N0 As Single
         Dim Testo1 As Testo
         Dim Riga As String
 
         NumAngoli = DomMMN.nAlfa
         NumPunti = DomMMN.nPun
-        bSius = Rett1.b
-        hSius = Rett1.h
-        cSius = Rett1.c
+        b = Rett1.b
+        h = Rett1.h
+        c = Rett1.c
 
         '
         ReDim Testo1.a(0)
@@ -196,7 +196,7 @@ Module Dominio
         AggiungiRiga(Testo1, Riga)
         Riga = "        Dati     sezione"
         AggiungiRiga(Testo1, Riga)
-        Riga = "        b = " & NumFormat("############          mm", bSius) & "        h = " & NumFormat("############          mm", hSius) & "        c = " & NumFormat("############          mm", cSius)
+        Riga = "        b = " & NumFormat("############          mm", b) & "        h = " & NumFormat("############          mm", h) & "        c = " & NumFormat("############          mm", c)
         AggiungiRiga(Testo1, Riga)
         Riga = "        Dati    armatura"
         AggiungiRiga(Testo1, Riga)
@@ -391,8 +391,8 @@ Module Dominio
         Else
             ' A vertical edge is encoded so that (y-n)/m = xA + y/1e20, which is xA to Single
             ' precision.
-            CoeffM = 10 ^ 20!
-            CoeffN = -(10 ^ 20!) * xA
+            CoeffM = Infinito
+            CoeffN = -Infinito * xA
         End If
 
     End Sub
@@ -412,8 +412,8 @@ Module Dominio
         Dim xx As Single
         Dim m, n As Single
         '
-        x1 = 1.0E+20
-        x2 = -1.0E+20
+        x1 = Infinito
+        x2 = -Infinito
         For i = 0 To nLati - 1
             ' determina solo i segmnenti che hanno un estremo dentro la y assegnata
             If (y > Math.Min(yP(i), yP(i + 1))) And (y < Math.Max(yP(i), yP(i + 1))) Then
@@ -423,7 +423,7 @@ Module Dominio
                 If m <> 0 Then ' lato non parallelo a y=costante
                     xx = (y - n) / m
                 Else ' lato parallelo a y=costante
-                    xx = 1.0E+20
+                    xx = Infinito
                 End If
                 x1 = Math.Min(x1, xx)
                 x2 = Math.Max(x2, xx)
