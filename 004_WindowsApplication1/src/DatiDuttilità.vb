@@ -8,7 +8,7 @@ Public Class DatiDuttilità
 
         ' Any TipoNL other than 2 selects the Takeda-Otani model, and only that model shows alfa
         ' and beta.
-        If Legame.TipoNL = 2 Then
+        If Legame.TipoNL = ElastoPlastico Then
             compBtn1.Checked = True
             compBtn2.Checked = False
             alfaLbl.Visible = False

@@ -7,10 +7,10 @@ Public Class DatiNonLin
         tmpBeta = Legame.beta
         ' TipoNL 2 is elasto-plastic and 3 is Takeda-Otani; any other value leaves the designer
         ' default, compBtn1.
-        If Legame.TipoNL = 2 Then
+        If Legame.TipoNL = ElastoPlastico Then
             compBtn1.Checked = True
             compBtn2.Checked = False
-        ElseIf Legame.TipoNL = 3 Then
+        ElseIf Legame.TipoNL = Takeda Then
             compBtn1.Checked = False
             compBtn2.Checked = True
         End If
@@ -49,9 +49,9 @@ Public Class DatiNonLin
         Legame.r = tmpR
         ' With the elasto-plastic model, alfa and beta keep their previous values in Legame.
         If compBtn1.Checked Then
-            Legame.TipoNL = 2
+            Legame.TipoNL = ElastoPlastico
         ElseIf compBtn2.Checked Then
-            Legame.TipoNL = 3
+            Legame.TipoNL = Takeda
             Legame.alfa = tmpAlfa
             Legame.beta = tmpBeta
         End If

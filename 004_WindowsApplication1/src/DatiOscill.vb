@@ -56,7 +56,7 @@ Public Class DatiOscill
             ' Stiffness follows from the stored T and m, so those two assignments must come first.
             ' For example, T = 1 s and m = 1 t give (2π/1)² · 1 ≈ 39.48.
             Definizioni.Legame.kEl = (2 * Math.PI / Definizioni.periodo) ^ 2 * Definizioni.m
-            If Definizioni.Legame.TipoLegame <> 1 Then
+            If Definizioni.Legame.TipoLegame <> Elastico Then
                 ' The incremental stiffness stays the ratio r times the new elastic stiffness,
                 ' except for TipoLegame 1.
                 Definizioni.Legame.kIncr = Definizioni.Legame.r * Definizioni.Legame.kEl

@@ -24,7 +24,7 @@ Public Class DatiResistenza
         tmpq = DatiRes.q
         rTxt.Text = Val_Null(Legame.r)
         ' Only TipoNL = 2 hides alfa and beta; any other value shows them.
-        If Legame.TipoNL = 2 Then
+        If Legame.TipoNL = ElastoPlastico Then
             compBtn1.Checked = True
             compBtn2.Checked = False
             alfaLbl.Visible = False

@@ -4,7 +4,7 @@ Public Class DatiSpettro
 
         ' VISUALIZZAZIONE OPZIONI
         smorzTxt.Text = Val_Null(smorzPerc)
-        If Legame.TipoLegame = 1 Then
+        If Legame.TipoLegame = Elastico Then
             smorzChk.Visible = False
             DuttLbl.Visible = False
             DuttTxt.Visible = False
@@ -36,7 +36,7 @@ Public Class DatiSpettro
             rTxt.Text = Val_Null(Legame.r)
             ' TipoLegame 2 is elastic-plastic and 3 is Takeda-Otani. Alfa and beta are loaded only
             ' for 3.
-            If Legame.TipoLegame = 2 Then
+            If Legame.TipoLegame = ElastoPlastico Then
                 compBtn1.Checked = True
                 compBtn2.Checked = False
             Else
@@ -90,7 +90,7 @@ Public Class DatiSpettro
 
         ' When TipoLegame is 1, only the damping is checked and saved. The ductility and model
         ' parameters are left untouched.
-        If Legame.TipoLegame = 1 Then GoTo no_legame
+        If Legame.TipoLegame = Elastico Then GoTo no_legame
         ' Ductility is range-checked for both nonlinear models. Val gives 0 for empty or
         ' non-numeric text, so a blank field fails this check.
         If Val(VirgPunt(DuttTxt.Text)) < 1 Then
@@ -115,14 +115,14 @@ no_legame:
         ' Globals are written only after every check has passed, so a rejected entry keeps the
         ' previous settings.
         smorzPerc = Val(VirgPunt(smorzTxt.Text))
-        If Legame.TipoLegame <> 1 Then
+        If Legame.TipoLegame <> Elastico Then
             smorzFisso = smorzChk.Checked
             dutt = Val(VirgPunt(DuttTxt.Text))
             Legame.r = Val(VirgPunt(rTxt.Text))
             If compBtn1.Checked Then
-                Legame.TipoLegame = 2
+                Legame.TipoLegame = ElastoPlastico
             ElseIf compBtn2.Checked Then
-                Legame.TipoLegame = 3
+                Legame.TipoLegame = Takeda
                 Legame.alfa = Val(VirgPunt(alfaTxt.Text))
                 Legame.beta = Val(VirgPunt(betaTxt.Text))
             End If

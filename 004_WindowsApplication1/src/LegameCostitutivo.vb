@@ -55,17 +55,17 @@ Module LegameCostitutivo
 
         Select Case Legame.TipoLegame
 
-            Case 1
+            Case Elastico
 
                 OrdinataLegame = fs_i + Legame.kEl * eps
 
-            Case 2
+            Case ElastoPlastico
 
                 fs = fs_i + Legame.kEl * eps
                 fs = Math.Min(fs, Legame.kIncr * u + (1 - Legame.r) * Legame.ySn)
                 OrdinataLegame = Math.Max(fs, Legame.kIncr * u - (1 - Legame.r) * Legame.ySn)
 
-            Case 3
+            Case Definizioni.Takeda
 
                 ' un nuovo u_i vuol dire che il passo precedente è chiuso
                 If u_i <> Legame.uIni Then

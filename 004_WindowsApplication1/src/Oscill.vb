@@ -59,7 +59,7 @@ Module Oscill
 
 
         ' attenzione: l'input potrebbe avere variato la resistenza !
-        If Legame.TipoLegame = 1 Then
+        If Legame.TipoLegame = Elastico Then
 
             ' An elastic law has no yield point, so ductility is reported as zero.
             duttReq = 0
@@ -274,7 +274,7 @@ Module Oscill
 
         ' The first run is elastic, and its peak restoring force is the reference strength for
         ' every q.
-        Legame.TipoLegame = 1
+        Legame.TipoLegame = Elastico
         i = 1
 
         Dim ug2() As Double = {}
@@ -440,7 +440,7 @@ Module Oscill
 
         ReDim SpettroRisp.Spo(iT), SpettroRisp.Vel(iT), SpettroRisp.Acc(iT)
 
-        LegameW.TipoLegame = 1
+        LegameW.TipoLegame = Elastico
 
         For i = 1 To iT
 
@@ -1044,19 +1044,19 @@ Module Oscill
 
         AggiungiRiga(TxtOut, "Smorzamento = " & smorzPerc & " %")
 
-        If Not smorzFisso And Legame.TipoLegame <> 1 Then AggiungiRiga(TxtOut, "   lo smorzamento varia in funzione della rigidezza secante") Else AggiungiRiga(TxtOut, "")
+        If Not smorzFisso And Legame.TipoLegame <> Elastico Then AggiungiRiga(TxtOut, "   lo smorzamento varia in funzione della rigidezza secante") Else AggiungiRiga(TxtOut, "")
 
         Select Case Legame.TipoLegame
 
-            Case 1 : AggiungiRiga(TxtOut, "Comportamento = elastico")
+            Case Elastico : AggiungiRiga(TxtOut, "Comportamento = elastico")
 
                 AggiungiRiga(TxtOut, "")
 
-            Case 2 : AggiungiRiga(TxtOut, "Comportamento = elasto-plastico")
+            Case ElastoPlastico : AggiungiRiga(TxtOut, "Comportamento = elasto-plastico")
 
                 AggiungiRiga(TxtOut, sNonLinOpp & FormatPlus("kincr/kel = #.###", Legame.r, "", "", "", "", "", "", ""))
 
-            Case 3 : AggiungiRiga(TxtOut, "Comportamento = Takeda-Otani")
+            Case Takeda : AggiungiRiga(TxtOut, "Comportamento = Takeda-Otani")
 
                 AggiungiRiga(TxtOut, sNonLinOpp & FormatPlus("kincr/kel = #.###, alfa = #.###, beta = #.###", Legame.r, Legame.alfa, Legame.beta, "", "", "", "", ""))
 
@@ -1085,7 +1085,7 @@ Module Oscill
         Dim TxtOut As Testo
         ReDim TxtOut.b(0)
 
-        If Legame.TipoLegame = 1 Then analisi = 1 Else analisi = 2
+        If Legame.TipoLegame = Elastico Then analisi = 1 Else analisi = 2
 
         TxtOut.NumRighe = 0 : TxtOut.RigaCorr = 0
 
@@ -1111,7 +1111,7 @@ Module Oscill
                     ' is appended.
                     sa = sa & "      " & StringaLungFissa(RispOsc(i).Commento, 18)
 
-                    If Legame.TipoLegame = 1 Then
+                    If Legame.TipoLegame = Elastico Then
 
                         sa = sa & "                                                "
 

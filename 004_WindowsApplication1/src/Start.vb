@@ -48,10 +48,10 @@ Private Sub Start_Load(ByVal sender As Object, ByVal e As System.EventArgs) Hand
     DefinisciPeriodi(Periodi)
 
     ' definisce legame costitutivo
-    Legame.TipoLegame = 1   ' lineare
+    Legame.TipoLegame = Elastico   ' lineare
     ' TipoNL is the law used whenever a nonlinear command runs; TipoLegame switches between it and
     ' 1.
-    Legame.TipoNL = 2       ' legame non lineare standard
+    Legame.TipoNL = ElastoPlastico       ' legame non lineare standard
     Legame.r = 0
     Legame.alfa = 0.3
     Legame.beta = 0.6
@@ -300,7 +300,7 @@ Private Sub RispostaLMnu_Click(ByVal sender As Object, ByVal e As System.EventAr
 
     ' modifica posizione di diagramma e oggetti associati
     NascondiDiagrammi()
-    Legame.TipoLegame = 1
+    Legame.TipoLegame = Elastico
     '    per evitare problema di stabilità empirica può essere utile ridurre, in funzione del periodo, l'ampiezza del passo di integrazione
     Legame.kEl = (2 * Math.PI / periodo) ^ 2 * m
     ' The step is the smaller of periodo / RappT and dtMin, so short periods get a finer step:
@@ -346,7 +346,7 @@ Private Sub RispostaNLMnu_Click(ByVal sender As Object, ByVal e As System.EventA
                 RispOsc(iAcc).Fy = DatiRes.Fy
             Else
                 '        calcolo spostamento e resistenza con analisi lineare
-                Legame.TipoLegame = 1
+                Legame.TipoLegame = Elastico
                 CalcolaRisposta(Accel(iAcc), 1, dTTemp, m, smorzPerc, smorzFisso, Legame, RispOsc(iAcc))
                 ' A linear peak force of 200 with q = 4 gives Fy = 50.
                 RispOsc(iAcc).Fy = RispOsc(iAcc).ForRMax / DatiRes.q
@@ -394,7 +394,7 @@ Private Sub RispostaMax_agMnu_Click(ByVal sender As Object, ByVal e As System.Ev
                 RispOsc(iAcc).Fy = DatiRes.Fy
             Else
                 '        calcolo spostamento e resistenza con analisi lineare
-                Legame.TipoLegame = 1
+                Legame.TipoLegame = Elastico
                 CalcolaRisposta(Accel(iAcc), 1, dTTemp, m, smorzPerc, smorzFisso, Legame, RispOsc(iAcc))
                 RispOsc(iAcc).Fy = RispOsc(iAcc).ForRMax / DatiRes.q
             End If
@@ -510,7 +510,7 @@ Private Sub SpettroElMnu_Click(ByVal sender As Object, ByVal e As System.EventAr
     ' modifica posizione di diagramma e oggetti associati
     NascondiDiagrammi()
 
-    Legame.TipoLegame = 1
+    Legame.TipoLegame = Elastico
     DeterminaSpettro()
 
     MostraDiagrammi()
@@ -544,7 +544,7 @@ Sub DeterminaSpettro()
         ' Each record starts from one-element arrays before the spectrum routine fills them.
         ReDim SpettroRisp(iAcc).T(0), SpettroRisp(iAcc).Spo(0)
         ReDim SpettroRisp(iAcc).Vel(0), SpettroRisp(iAcc).Acc(0)
-        If Legame.TipoLegame = 1 Then
+        If Legame.TipoLegame = Elastico Then
             SpettroRisp(iAcc).dutt = 1
             CalcolaSpettroElastico(Accel(iAcc), smorzPerc, Legame, SpettroRisp(iAcc))
         Else
@@ -660,7 +660,7 @@ Sub MostraDiagrammi()
             SelezioneCmb.Items.Add("velocità")
             SelezioneCmb.Items.Add("accelerazione assoluta")
             ' per ora questa condizione viene mantenuta invariante
-            If Legame.TipoLegame <> 1 And AccCorr >= 1 And AccCorr <= nAcc Then
+            If Legame.TipoLegame <> Elastico And AccCorr >= 1 And AccCorr <= nAcc Then
                 If MaxAbsD(RispMax(AccCorr).nVal, RispMax(AccCorr).dReq) > 1 Then
                     SelezioneCmb.Items.Add("duttilità richiesta")
                 End If
@@ -1076,7 +1076,7 @@ Sub VisualizzaRispostaMassima()
     ' 1.
     If iMax > 0 And iMin = iMax Then
         ' A peak ductility demand of 1 or less is reported as linear elastic.
-        If Legame.TipoLegame = 1 Or MaxAbsD(RispMax(AccCorr).nVal, RispMax(AccCorr).dReq) <= 1 Then
+        If Legame.TipoLegame = Elastico Or MaxAbsD(RispMax(AccCorr).nVal, RispMax(AccCorr).dReq) <= 1 Then
             OutLbl.Text = "comportamento elastico lineare"
         Else
             If QualeDiagramma = 3 Then      ' accelerazioni in g
