@@ -40,7 +40,7 @@ Public Class Start
 ''' </summary>
 Private Sub Start_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-    Me.Text = "Oscill 2.2.a del 02.16"
+    Me.Text = "Oscill" & Vers
 
     ' definisce campo dei periodi
     Periodi.Auto = 1
@@ -574,7 +574,7 @@ Private Sub InfoMnu_Click(ByVal sender As Object, ByVal e As System.EventArgs) H
     Dim StrInfo(18) As String
     Dim iStr As System.Int16, StrInfoTot As String
     StrInfo(1) = "  Oscill (oscillatore semplice)"
-    StrInfo(2) = "  versione  2.2.a del 02.16"
+    StrInfo(2) = "  versione " & Vers
     StrInfo(3) = ""
     StrInfo(4) = "  Il programma valuta la risposta di un oscillatore semplice ad un accelerogramma, nonché gli spettri di risposta"
     StrInfo(5) = ""
