@@ -19,10 +19,10 @@ Public Class DatiNonLin
     ''' <summary>
     ''' Both buttons share this refresh; one toggle raises it for each button.
     ''' </summary>
-    Private Sub compBtn2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles compBtn1.CheckedChanged
+    Private Sub compBtn1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles compBtn1.CheckedChanged
         Controlla_compBtn()
     End Sub
-    Private Sub compBtn3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles compBtn2.CheckedChanged
+    Private Sub compBtn2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles compBtn2.CheckedChanged
         Controlla_compBtn()
     End Sub
     Private Sub OkBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkBtn.Click
