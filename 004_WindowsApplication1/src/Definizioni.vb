@@ -183,20 +183,12 @@ Module Definizioni
 
    ''' <summary>
    ''' Righe di testo per i file di uscita. AggiungiRiga e SalvaOutput (006_Tel2008/src/Testo.vb)
-   ''' lavorano sul campo a; b è il nome con cui lo chiama questo programma.
+   ''' lavorano sul campo a.
    ''' </summary>
    Public Structure Testo
       Public NumRighe As Integer
       Public RigaCorr As Integer
       Public a() As String
-      Public Property b As String()
-         Get
-            Return a
-         End Get
-         Set(ByVal Valore As String())
-            a = Valore
-         End Set
-      End Property
    End Structure
 
    Public RappT As Double = 100

@@ -1083,7 +1083,7 @@ Module Oscill
         Dim k As Integer
 
         Dim TxtOut As Testo
-        ReDim TxtOut.b(0)
+        ReDim TxtOut.a(0)
 
         If Legame.TipoLegame = Elastico Then analisi = 1 Else analisi = 2
 
@@ -1169,7 +1169,7 @@ Module Oscill
         Dim ng As Int16
 
         Dim TxtOut As Testo
-        ReDim TxtOut.b(0)
+        ReDim TxtOut.a(0)
 
         TxtOut.NumRighe = 0 : TxtOut.RigaCorr = 0
 
@@ -1270,7 +1270,7 @@ Module Oscill
         Dim nT As Integer
 
         Dim TxtOut As Testo
-        ReDim TxtOut.b(0)
+        ReDim TxtOut.a(0)
 
         TxtOut.NumRighe = 0 : TxtOut.RigaCorr = 0
 
