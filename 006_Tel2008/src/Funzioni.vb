@@ -60,8 +60,8 @@ Module Funzioni
         Dim I As Short
 
         ' Ini and Fin are inclusive. If Fin < Ini, V(Ini) is returned.
-        Max1 = V(CShort(Ini))
-        For I = CShort(Ini + 1) To CShort(Fin)
+        Max1 = V(Ini)
+        For I = Ini + 1 To Fin
             If V(I) > Max1 Then Max1 = V(I)
         Next
     End Function
@@ -69,8 +69,8 @@ Module Funzioni
     Public Function Max1D(ByVal Ini As Short, ByVal Fin As Short, ByVal V As Double()) As Double
         Dim I As Short
 
-        Max1D = V(CShort(Ini))
-        For I = CShort(Ini + 1) To CShort(Fin)
+        Max1D = V(Ini)
+        For I = Ini + 1 To Fin
             If V(I) > Max1D Then Max1D = V(I)
         Next
     End Function
@@ -78,8 +78,8 @@ Module Funzioni
     Public Function Min1(ByVal Ini As Short, ByVal Fin As Short, ByVal V As Single()) As Double
         Dim I As Short
 
-        Min1 = V(CShort(Ini))
-        For I = CShort(Ini + 1) To CShort(Fin)
+        Min1 = V(Ini)
+        For I = Ini + 1 To Fin
             If V(I) < Min1 Then Min1 = V(I)
         Next
     End Function
@@ -87,8 +87,8 @@ Module Funzioni
     Public Function Min1D(ByVal Ini As Short, ByVal Fin As Short, ByVal V As Double()) As Double
         Dim I As Short
 
-        Min1D = V(CShort(Ini))
-        For I = CShort(Ini + 1) To CShort(Fin)
+        Min1D = V(Ini)
+        For I = Ini + 1 To Fin
             If V(I) < Min1D Then Min1D = V(I)
         Next
     End Function
