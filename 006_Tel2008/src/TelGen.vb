@@ -11,13 +11,13 @@ Module TelGen
 
         'Richiede i dati del problema
         'input Txinp --> output Txeco
-        InputIntestaz(Txtinp, TxtEco, Info.Prog, Info.Vers, TelG.Intest, ER)
+        InputIntestaz(TxtInp, TxtEco, Info.Prog, Info.Vers, TelG.Intest, ER)
 
         If ER Then Return
         InputIndGen(TxtInp, TxtEco, TelG.Nodi, TelG.Aste, TelG.Traversi, ER)
 
         If ER Then Return
-        InputIndMatSez(Txtinp, TxtEco, Info.Vers, MatCorr.NumMat, SezCorr.NumSez, ER)
+        InputIndMatSez(TxtInp, TxtEco, Info.Vers, MatCorr.NumMat, SezCorr.NumSez, ER)
 
         If ER Then Return
         Dim nnod, nast, ntrav, nsez, nmat As Integer
@@ -51,7 +51,7 @@ Module TelGen
         If ER Then Return
         Dim E, G, L, QT As Double
         If nmat = 0 Then
-            InputModElast(Txtinp, TxtEco, Info.SistInt, L, QT, E, G, ER)
+            InputModElast(TxtInp, TxtEco, Info.SistInt, L, QT, E, G, ER)
 
             If ER Then Return
             ' With no material table, a single material 1 is built from the one E, G pair, and its
@@ -583,8 +583,8 @@ Module TelGen
                                RModale.N1, RModale.N2, _
                                RModale.SqF)
                             Else
-                                AggiungiRiga(txtout, "")
-                                AggiungiRiga(txtout, "Spostamenti e caratteristiche di sollecitazione presi in considerazione ma non stampati")
+                                AggiungiRiga(TxtOut, "")
+                                AggiungiRiga(TxtOut, "Spostamenti e caratteristiche di sollecitazione presi in considerazione ma non stampati")
                             End If
 
                         Next
@@ -606,7 +606,7 @@ Module TelGen
                             RigSolGen.V1, RigSolGen.V2, _
                             RigSolGen.N1, RigSolGen.N2)
 
-                        OutputIpotesiGen(TxtOut, Info.DefTag, TelG.wnkl)
+                        OutputIpotesiGen(TxtOut, Info.DefTag, TelG.Wnkl)
 
                     End If
                 End With
