@@ -293,16 +293,16 @@ Module TelGen
 
                     If .MoAn Then
 
-                        Dim Mod1 As FormaModaleGen
-                        Dim ngdl As Integer
+                        Dim ModalGen As FormaModaleGen
+                        Dim nMod As Integer
 
-                        ngdl = .nMod
+                        nMod = .nMod
 
 
-                        ReDim Mod1.EigVal(ntrav), Mod1.EigVet(ntrav, ntrav), _
-                              Mod1.T(ngdl), Mod1.Beta(ngdl), Mod1.Part(ngdl), Mod1.MasMod(ngdl), _
-                              Mod1.Forze(ntrav, ngdl), Mod1.FX(ntrav, ngdl), Mod1.RMod(ngdl), _
-                              CurrP(ngdl)
+                        ReDim ModalGen.EigVal(ntrav), ModalGen.EigVet(ntrav, ntrav), _
+                              ModalGen.T(nMod), ModalGen.Beta(nMod), ModalGen.Part(nMod), ModalGen.MasMod(nMod), _
+                              ModalGen.Forze(ntrav, nMod), ModalGen.FX(ntrav, nMod), ModalGen.RMod(nMod), _
+                              CurrP(nMod)
 
                         Dim Mast As Double
 
@@ -320,7 +320,7 @@ Module TelGen
 
 
                         AnalisiModale(TelG.Klat, Mas, Mast, _
-                        ntrav, ngdl, Mod1.EigVal, Mod1.EigVet, Mod1.T, Mod1.Part, Mod1.MasMod, Mod1.Forze, _
+                        ntrav, nMod, ModalGen.EigVal, ModalGen.EigVet, ModalGen.T, ModalGen.Part, ModalGen.MasMod, ModalGen.Forze, _
                         CurrP, ER)
                         If ER Then
                             Exit Sub
@@ -328,25 +328,25 @@ Module TelGen
                         Dim Fx, MaxMass As Double
                         Dim Rno As Integer
                         MaxMass = 0
-                        For j = 1 To ngdl
+                        For j = 1 To nMod
                             'Calcola le forze massime per ogni modo
-                            Mod1.Beta(j) = Risposta(Mod1.T(j), .Spettro)
+                            ModalGen.Beta(j) = Risposta(ModalGen.T(j), .Spettro)
                             ' Peak floor force factor for the mode is spectral value times
                             ' participation times g (9.81). For example, Beta=0.25 and Part=1.2
                             ' give Fx=2.943, which scales each floor's Forze entry.
-                            Fx = Mod1.Beta(j) * Mod1.Part(j) * 9.81
+                            Fx = ModalGen.Beta(j) * ModalGen.Part(j) * 9.81
                             For Rno = 1 To ntrav
-                                Mod1.FX(Rno, j) = Fx * Mod1.Forze(Rno, j)
+                                ModalGen.FX(Rno, j) = Fx * ModalGen.Forze(Rno, j)
                             Next
                             ' The principal mode is the one with the largest modal mass. On a tie
                             ' the first one is kept.
-                            If Mod1.MasMod(j) > MaxMass Then Mod1.ModPrinc = j : MaxMass = Mod1.MasMod(j)
+                            If ModalGen.MasMod(j) > MaxMass Then ModalGen.ModPrinc = j : MaxMass = ModalGen.MasMod(j)
                         Next
 
-                        For j = 1 To ngdl
+                        For j = 1 To nMod
 
                             ' Fresh zeroed arrays for every mode. CurrP is resized to gdls,
-                            ' replacing the ngdl-sized vector used by AnalisiModale.
+                            ' replacing the nMod-sized vector used by AnalisiModale.
                             ReDim TelG.Ris(i).vx(nnod), TelG.Ris(i).vy(nnod), TelG.Ris(i).rot(nnod), _
                                   TelG.Ris(i).M1(nast), TelG.Ris(i).M2(nast), _
                                   TelG.Ris(i).V1(nast), TelG.Ris(i).V2(nast), _
@@ -366,7 +366,7 @@ Module TelGen
                             ' EigVal is omega squared (its square root is taken for Omega), so
                             ' this is spectral acceleration over omega squared. For example, 2.943
                             ' / 400 = 0.00736.
-                            SpostRT = (Mod1.Beta(j) * Mod1.Part(j) * 9.81 / Mod1.EigVal(j))
+                            SpostRT = (ModalGen.Beta(j) * ModalGen.Part(j) * 9.81 / ModalGen.EigVal(j))
 
                             Dim k1 As Integer
                             k1 = 0
@@ -375,9 +375,9 @@ Module TelGen
                             ' skips to that floor's 0. Each floor must have at least one node and
                             ' its closing 0, or k1 runs into the next floor.
                             For Rno = 1 To ntrav
-                                CurrP(Rno) = SpostRT * Mod1.EigVet(Rno, j)
+                                CurrP(Rno) = SpostRT * ModalGen.EigVet(Rno, j)
                                 k1 = k1 + 1
-                                .F(TelG.NI(k1), 1) = Mod1.FX(Rno, j)
+                                .F(TelG.NI(k1), 1) = ModalGen.FX(Rno, j)
                                 Do
                                     k1 = k1 + 1
                                 Loop While TelG.NI(k1) <> 0
@@ -417,7 +417,7 @@ Module TelGen
                             SpostamentiNodiGen(nnod, TelG.N, CurrP, TelG.Ris(i).vx, TelG.Ris(i).vy, TelG.Ris(i).rot)
 
 
-                            Mod1.RMod(j) = TelG.Ris(i)
+                            ModalGen.RMod(j) = TelG.Ris(i)
                             ' CurrP is reset so the next mode starts from zero.
                             ReDim CurrP(gdls)
 
@@ -427,30 +427,30 @@ Module TelGen
                         If Info.SovrCQC = False Then
                             ' The per-mode results in RMod are combined into one result for the
                             ' case. The principal mode index is passed along.
-                            TelG.Ris(i) = SovrapposizioneSRSS(Mod1.RMod, nnod, nast, RigSol, NlatSol, gdls, ngdl, Mod1.ModPrinc)
+                            TelG.Ris(i) = SovrapposizioneSRSS(ModalGen.RMod, nnod, nast, RigSol, NlatSol, gdls, nMod, ModalGen.ModPrinc)
                         Else
 
                             Dim W As Short
 
-                            ReDim Mod1.Omega(ngdl), Mod1.Rgrec(ngdl, ngdl)
+                            ReDim ModalGen.Omega(nMod), ModalGen.Rgrec(nMod, nMod)
                             ' CQC uses a fixed 5% damping ratio for every mode.
-                            Mod1.zita = 0.05
+                            ModalGen.zita = 0.05
 
-                            For W = 1 To ngdl
+                            For W = 1 To nMod
                                 ' Circular frequency from the eigenvalue. For example, EigVal=400
                                 ' gives Omega=20.
-                                Mod1.Omega(W) = Math.Sqrt(Mod1.EigVal(W))
+                                ModalGen.Omega(W) = Math.Sqrt(ModalGen.EigVal(W))
                             Next
 
                             ' Fills Rgrec with the mode-pair correlation coefficients that CQC
                             ' needs.
-                            CoeffInvMod(ngdl, Mod1.Omega, Mod1.zita, Mod1.Rgrec)
+                            CoeffInvMod(nMod, ModalGen.Omega, ModalGen.zita, ModalGen.Rgrec)
 
-                            TelG.Ris(i) = SovrapposizioneCQC(Mod1.RMod, nnod, nast, RigSol, NlatSol, gdls, ngdl, Mod1.ModPrinc, Mod1.Rgrec)
+                            TelG.Ris(i) = SovrapposizioneCQC(ModalGen.RMod, nnod, nast, RigSol, NlatSol, gdls, nMod, ModalGen.ModPrinc, ModalGen.Rgrec)
 
                         End If
 
-                        TelG.FMod(i) = Mod1
+                        TelG.FMod(i) = ModalGen
 
 
                     End If
@@ -503,9 +503,9 @@ Module TelGen
             For ncar = 1 To .nCar
 
                 With .Car(ncar)
-                    Dim RigSolGen As RisultatiGen
+                    Dim RisGen As RisultatiGen
                     If .QN > 0 Or .QA > 0 Then
-                        RigSolGen = TelG.Ris(ncar)
+                        RisGen = TelG.Ris(ncar)
 
                         AggiungiRiga(TxtOut, "")
                         AggiungiRiga(TxtOut, "")
@@ -520,32 +520,32 @@ Module TelGen
 
                         OutputRisGen(TxtOut, Info.SistInt, nnod, nast, ntrav, TelG.Nlat, _
                             TelG.V, TelG.KV, TelG.NI, TelG.N, _
-                            RigSolGen.R, _
-                            RigSolGen.vx, RigSolGen.vy, RigSolGen.rot, _
-                            RigSolGen.M1, RigSolGen.M2, _
-                            RigSolGen.V1, RigSolGen.V2, _
-                            RigSolGen.N1, RigSolGen.N2)
+                            RisGen.R, _
+                            RisGen.vx, RisGen.vy, RisGen.rot, _
+                            RisGen.M1, RisGen.M2, _
+                            RisGen.V1, RisGen.V2, _
+                            RisGen.N1, RisGen.N2)
 
                         OutputSquilGen(TxtOut, Info.SistInt, nnod, nast, ntrav, TelG.Nlat, _
                             TelG.V, TelG.KV, TelG.NI, TelG.PI, TelG.N, _
-                            RigSolGen.R, _
-                            RigSolGen.vx, RigSolGen.vy, RigSolGen.rot, _
-                            RigSolGen.M1, RigSolGen.M2, _
-                            RigSolGen.V1, RigSolGen.V2, _
-                            RigSolGen.N1, RigSolGen.N2, _
-                            RigSolGen.SqF)
+                            RisGen.R, _
+                            RisGen.vx, RisGen.vy, RisGen.rot, _
+                            RisGen.M1, RisGen.M2, _
+                            RisGen.V1, RisGen.V2, _
+                            RisGen.N1, RisGen.N2, _
+                            RisGen.SqF)
 
                         OutputIpotesiGen(TxtOut, Info.DefTag, TelG.Wnkl)
 
                     ElseIf .MoAn Then
                         Dim ModalGen As FormaModaleGen
                         Dim RModale As RisultatiGen
-                        Dim ngdl As Integer
+                        Dim nMod As Integer
 
 
                         ModalGen = TelG.FMod(ncar)
 
-                        ngdl = .nMod
+                        nMod = .nMod
 
                         AggiungiRiga(TxtOut, "")
                         AggiungiRiga(TxtOut, "")
@@ -556,7 +556,7 @@ Module TelGen
 
                         OutputSpettro(TxtOut, .Spettro)
 
-                        For j = 1 To ngdl
+                        For j = 1 To nMod
                             RModale = ModalGen.RMod(j)
 
                             OutputModi(TxtOut, Info.SistInt, ntrav, j, ModalGen.EigVal, ModalGen.EigVet, ModalGen.T, ModalGen.Beta, ModalGen.Part, ModalGen.MasMod, ModalGen.FX)
@@ -591,7 +591,7 @@ Module TelGen
 
                         'Inviluppo dei modi
 
-                        RigSolGen = TelG.Ris(ncar)
+                        RisGen = TelG.Ris(ncar)
 
                         AggiungiRiga(TxtOut, "")
                         AggiungiRiga(TxtOut, "")
@@ -600,11 +600,11 @@ Module TelGen
 
                         OutputRisGen(TxtOut, Info.SistInt, nnod, nast, ntrav, TelG.Nlat, _
                             TelG.V, TelG.KV, TelG.NI, TelG.N, _
-                            RigSolGen.R, _
-                            RigSolGen.vx, RigSolGen.vy, RigSolGen.rot, _
-                            RigSolGen.M1, RigSolGen.M2, _
-                            RigSolGen.V1, RigSolGen.V2, _
-                            RigSolGen.N1, RigSolGen.N2)
+                            RisGen.R, _
+                            RisGen.vx, RisGen.vy, RisGen.rot, _
+                            RisGen.M1, RisGen.M2, _
+                            RisGen.V1, RisGen.V2, _
+                            RisGen.N1, RisGen.N2)
 
                         OutputIpotesiGen(TxtOut, Info.DefTag, TelG.Wnkl)
 
