@@ -199,7 +199,7 @@ Public Class FormBase
     ' ----------------------------------------------------------------------------------------------
 
     Private Sub ApriDatiToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ApriDatiToolStripMenuItem.Click
-        Dim Dati As OpenFileDialog, ok As Boolean
+        Dim Dati As OpenFileDialog, NoDati As Boolean
         Dim MsgVal As Short, OpenFlag As Boolean = True
         ' The same prompt as on exit, but with a Cancel that abandons opening a new file and keeps
         ' the current results.
@@ -231,7 +231,7 @@ Public Class FormBase
             MnuDiagrN.Enabled = False
             MnuEcoDati.Enabled = False
             MnuRisultati.Enabled = False
-            ApriFileDati(ok)
+            ApriFileDati(NoDati)
             ' Results of the previous run can no longer be saved once new data are loaded.
             MnuSalvaRis.Enabled = False
             MnuSalvaExcel.Enabled = False
@@ -606,7 +606,7 @@ Public Class FormBase
         Dim NC As Point, NM1 As Point, NM2 As Point, NT As Point
         Dim NI1 As Point, NI2 As Point
         Dim j As Short
-        Dim StrTmp1 As String, StrTmp2 As String
+        Dim TestoScale As String, UnitaForza As String
 
         ' Text views (5 echo, 6 results, 7 help) and the "nothing selected" state (0) draw nothing
         ' here.
@@ -767,8 +767,8 @@ Public Class FormBase
                 Grafica.DisegnaSchema(0, e, TelCorr.Nodi, TelCorr.X, TelCorr.Y, TelCorr.Aste, TelCorr.Estr, NC)
                 ' The unit suffix is kN for the international system and t for the technical one.
                 ' The moment label appends "m" to make kNm or tm.
-                If Info.SistInt Then StrTmp2 = " kN" Else StrTmp2 = " t"
-                StrTmp1 = "Scala lunghezze 1 :" & Str(Scala.Ls)
+                If Info.SistInt Then UnitaForza = " kN" Else UnitaForza = " t"
+                TestoScale = "Scala lunghezze 1 :" & Str(Scala.Ls)
                 ' CurrCondCar is 0 until a calculation has run; in that case only the scheme is
                 ' drawn and no diagram is attempted.
                 j = CShort(CurrCondCar)
@@ -777,17 +777,17 @@ Public Class FormBase
                     Grafica.DisegnaDiagramma(e, SceltaVis - 1, TelCorr.Nodi, TelCorr.X, TelCorr.Y, TelCorr.Aste, TelCorr.Estr, TelCorr.Car(j).P, TelCorr.Ris(j), NC)
                 End If
                 If SceltaVis = 2 Then
-                    StrTmp1 = StrTmp1 & vbLf & "Scala momento 1 mm =" & Str(Scala.M)
-                    StrTmp1 = StrTmp1 & StrTmp2 & "m"
-                    LblScale.Text = StrTmp1
+                    TestoScale = TestoScale & vbLf & "Scala momento 1 mm =" & Str(Scala.M)
+                    TestoScale = TestoScale & UnitaForza & "m"
+                    LblScale.Text = TestoScale
                 ElseIf SceltaVis = 3 Then
-                    StrTmp1 = StrTmp1 & vbLf & "Scala taglio 1 mm =" & Str(Scala.V)
-                    StrTmp1 = StrTmp1 + StrTmp2
-                    LblScale.Text = StrTmp1
+                    TestoScale = TestoScale & vbLf & "Scala taglio 1 mm =" & Str(Scala.V)
+                    TestoScale = TestoScale + UnitaForza
+                    LblScale.Text = TestoScale
                 ElseIf SceltaVis = 4 Then
-                    StrTmp1 = StrTmp1 & vbLf & "Scala sforzo normale 1 mm =" & Str(Scala.N)
-                    StrTmp1 = StrTmp1 + StrTmp2
-                    LblScale.Text = StrTmp1
+                    TestoScale = TestoScale & vbLf & "Scala sforzo normale 1 mm =" & Str(Scala.N)
+                    TestoScale = TestoScale + UnitaForza
+                    LblScale.Text = TestoScale
                 End If
 
         End Select
@@ -876,16 +876,16 @@ Public Class FormBase
     Sub SalvaRisultati()
         ' Asks where to save the report TxtOut. A cancelled dialog returns with RisultDaSalvare
         ' still True; this is what makes the exit, close and open prompts ask again.
-        Dim Risult As SaveFileDialog, Est As String
+        Dim Risult As SaveFileDialog, NomeProposto As String
         Risult = New SaveFileDialog
         ' The suggested name is the last output file name if there is one. Otherwise it is the
         ' input file name with extension .out.
         If Info.FO <> "" Then
-            Est = NomeFileConEst(Info.FO)
+            NomeProposto = NomeFileConEst(Info.FO)
         Else
-            Est = NomeFileSenzaEst(Info.FI) & ".out"
+            NomeProposto = NomeFileSenzaEst(Info.FI) & ".out"
         End If
-        Risult.FileName = Est
+        Risult.FileName = NomeProposto
         Risult.Filter = "File di output per Tel2008 (*.*)|*.*"
         If Risult.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
             Exit Sub
