@@ -11,13 +11,11 @@ Module MoAna
     Public Sub InputSpettro(ByRef tInp As Testo, ByRef tEco As Testo,
             ByRef S As DatiSpettro, ByRef ER As Integer)
 
-        Dim Tlett As String
         Dim i As Short, nc As Short, [iS] As Short
 
         ' .......................................... scelta del tipo di Spettro
         With S
-            Tlett = PrelevaStringa(tInp, ER)
-            .TipoSpettro = Val(Tlett)
+            .TipoSpettro = Val(PrelevaStringa(tInp, ER))
             AggiungiRiga(TxtEco, "'--- tipo di spettro " & CStr(S.TipoSpettro))
 
             Select Case .TipoSpettro
