@@ -30,7 +30,7 @@ Public Class FormBase
         ' calculation.
         Dim NoDati As Boolean, NoCalc As Boolean
 
-        Me.Text = "Tel2008 - versione 5.1.p"
+        Me.Text = NomeProgramma & " - versione " & VersioneProgramma
 
         ' Starts with no view selected and every view control hidden.
         ResetSceltaVis()
@@ -1043,7 +1043,7 @@ Public Class FormBase
         ' The ReDim bound, the highest index assigned and NumRighe must agree. Adding a line of
         ' help means changing all three.
         ReDim TxtInfo.a(20)
-        TxtInfo.a(1) = "Tel2008 - versione 5.1.p del 12.16"
+        TxtInfo.a(1) = NomeProgramma & " - versione " & VersioneProgramma & " del " & DataProgramma
         TxtInfo.a(2) = ""
         TxtInfo.a(3) = "Il programma Tel2008 è una evoluzione dei programmi " & _
          "TELGEN, TELRET e TELSPA, descritti nel libro: " & _

@@ -479,7 +479,7 @@ Module TelGen
         nnod = TelG.Nodi : nast = TelG.Aste : ntrav = TelG.Traversi
         nsez = SezCorr.NumSez : nmat = MatCorr.NumMat
 
-        OutputIntestaz(TxtOut, "TELGEN 5.1.p", Info.FI, TelG.Intest)
+        OutputIntestaz(TxtOut, "TELGEN " & VersioneProgramma, Info.FI, TelG.Intest)
         OutputNodiGen(TxtOut, nnod, TelG.X, TelG.Y, _
                       TelG.V, TelG.VCed, _
                       TelG.KV)

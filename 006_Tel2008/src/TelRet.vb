@@ -489,7 +489,7 @@ Module TelRet
         Dim c, m As Integer
         ResetTesto(TxtOut)
         NumeraRet(TelR)
-        OutputIntestaz(TxtOut, "TELRET 5.1.p", Info.FI, TelR.Intest)
+        OutputIntestaz(TxtOut, "TELRET " & VersioneProgramma, Info.FI, TelR.Intest)
         StampaDatiRet(TxtOut, TelR)
         If MatCorr.NumMat = 0 Then
             OutputModElast(TxtOut, Info.SistInt, Info.DefTag, MatCorr.E(1), MatCorr.G(1))
