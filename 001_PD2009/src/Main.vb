@@ -42,11 +42,11 @@ Module Main
         Dim PathFile As String
         PathFile = "c:\ProvaPD09"
 
-        Dim maxM(3) As Single
+        Dim N0(3) As Single
         Dim i As Int16
-        maxM(1) = 0
-        maxM(2) = 500
-        maxM(3) = 1000
+        N0(1) = 0
+        N0(2) = 500
+        N0(3) = 1000
 
         Dim angolo As Single
         Dim alfa As Int16
@@ -167,12 +167,12 @@ Module Main
         '########################
         Dim CAxAdim(nAlfa) As Single, CAyAdim(nAlfa) As Single
         For numDiagr As Int16 = 1 To 3
-            Dim Mwx As Single
-            Mwx = maxM(numDiagr) * 1000
-            ' Mwx is compared with the axial force sum N, not with a moment. Both end rows have
-            ' uniform strain, so their N is the same at every angle and checking alfa = 0 covers
+            Dim N As Single
+            N = N0(numDiagr) * 1000
+            ' N is the axial force of the cut, N0 being in kN. Both end rows have
+            ' uniform strain, so their axial force is the same at every angle and checking alfa = 0 covers
             ' them all. Outside that range the whole curve is written as zero.
-            If Mwx < Ccz(0, 0) + Cz(0, 0) Or Mwx > Ccz(0, nPun) + Cz(0, nPun) Then
+            If N < Ccz(0, 0) + Cz(0, 0) Or N > Ccz(0, nPun) + Cz(0, nPun) Then
                 '####################################################################
                 'Proiezione dominio lungo diagonale (diagramma di interazione lineare)
                 '####################################################################
@@ -186,14 +186,14 @@ Module Main
                 '####################################################################
                 For alfa = 0 To nAlfa
                     For ipun = 1 To nPun
-                        ' Takes the first point whose N exceeds Mwx and interpolates Mx and My
-                        ' linearly in N from the previous point. This assumes N grows with ipun
+                        ' Takes the first point whose axial force exceeds N and interpolates Mx and My
+                        ' linearly in it from the previous point. This assumes it grows with ipun
                         ' along each angle.
-                        If Mwx < Ccz(alfa, ipun) + Cz(alfa, ipun) Then
+                        If N < Ccz(alfa, ipun) + Cz(alfa, ipun) Then
                             CAxAdim(alfa) = ValInterpolato(Ccz(alfa, ipun - 1) + Cz(alfa, ipun - 1), Ccx(alfa, ipun - 1) + Cx(alfa, ipun - 1), _
-                                Ccz(alfa, ipun) + Cz(alfa, ipun), Ccx(alfa, ipun) + Cx(alfa, ipun), Mwx)
+                                Ccz(alfa, ipun) + Cz(alfa, ipun), Ccx(alfa, ipun) + Cx(alfa, ipun), N)
                             CAyAdim(alfa) = ValInterpolato(Ccz(alfa, ipun - 1) + Cz(alfa, ipun - 1), Ccxy(alfa, ipun - 1) + Cxy(alfa, ipun - 1), _
-                                Ccz(alfa, ipun) + Cz(alfa, ipun), Ccxy(alfa, ipun) + Cxy(alfa, ipun), Mwx)
+                                Ccz(alfa, ipun) + Cz(alfa, ipun), Ccxy(alfa, ipun) + Cxy(alfa, ipun), N)
                             Exit For
                         End If
                     Next ipun
@@ -206,7 +206,7 @@ Module Main
             unFile = FreeFile()
             ' Trim(Val(numDiagr)) yields "1" to "3", naming the files ...mm1.txt to ...mm3.txt.
             FileOpen(unFile, PathFile & "mm" & Trim(Val(numDiagr)) & ".txt", OpenMode.Output)
-            Write(unFile, Mwx)
+            Write(unFile, N)
             WriteLine(unFile)
             For alfa = 0 To nAlfa
                 ' Mx is normalised by its value at alfa = 0 and My by its value at alfa = nAlfa.
