@@ -668,7 +668,7 @@ Module Oscill
 
         Dim i As Int16
         Dim ky As Int16
-        Dim gigio As String
+        Dim riga As String
         Dim j As Int16
         Dim ni As Int16
         Dim nj As Int16
@@ -701,15 +701,15 @@ Module Oscill
 
         Do
 
-            gigio = LineInput(i)
+            riga = LineInput(i)
             j = j + 1
 
             'legge i dati
             If j = RigaSito Then
 
-                If IniSito > 0 And IniSito <= Len(gigio) Then
+                If IniSito > 0 And IniSito <= Len(riga) Then
 
-                    Sito = Right(gigio, Len(gigio) - IniSito + 1)
+                    Sito = Right(riga, Len(riga) - IniSito + 1)
 
                 End If
 
@@ -717,11 +717,11 @@ Module Oscill
 
             ' Val reads the leading number with '.' as decimal separator whatever the system
             ' locale.
-            If LeggiDt = 2 And j = RigaDt Then dtLetto = Val(gigio)
+            If LeggiDt = 2 And j = RigaDt Then dtLetto = Val(riga)
 
             ' A negative header count skips lines starting with '*', and the first other line is
             ' read as data.
-            If nVrig < 0 And Left(gigio, 1) <> "*" Then nVrig = 0
+            If nVrig < 0 And Left(riga, 1) <> "*" Then nVrig = 0
 
             If nVrig > 0 Then
 
@@ -729,7 +729,7 @@ Module Oscill
 
             ElseIf nVrig = 0 Then
 
-                ky = Len(gigio)
+                ky = Len(riga)
 
                 If LeggiDt = 0 Then
 
@@ -755,7 +755,7 @@ Module Oscill
 
                     If LeggiDt = 0 Then
 
-                        tg(nCop) = Val(Mid(gigio, nj, nCarC))
+                        tg(nCop) = Val(Mid(riga, nj, nCarC))
 
                         nj = nj + nCarC
 
@@ -767,7 +767,7 @@ Module Oscill
 
                     End If
 
-                    u2g(nCop) = Val(Mid(gigio, nj, nCarC)) * u2scale
+                    u2g(nCop) = Val(Mid(riga, nj, nCarC)) * u2scale
 
                     nj = nj + nCarC
 
