@@ -129,13 +129,13 @@ Module Funzioni
 
         With NF
             Dim NP, NI As Short
-            Dim NF2AM, Aus As String
+            Dim NFRev, Aus As String
 
-            NF2AM = RevStringa(Replace(NF, "/", "\"))
+            NFRev = RevStringa(Replace(NF, "/", "\"))
             NP = Len(NF)
             ' Searching the reversed string finds the last separator ("\" or "/"), and a path
             ' ending in one gives "".
-            NI = InStr(NF2AM, "\")
+            NI = InStr(NFRev, "\")
             Aus = ""
             If NI = 0 Then
                 Aus = NF
@@ -189,11 +189,11 @@ Module Funzioni
 
         With NF
             Dim NP, NI As Short
-            Dim NF2AM, Aus As String
+            Dim NFRev, Aus As String
 
-            NF2AM = RevStringa(Replace(NF, "/", "\"))
+            NFRev = RevStringa(Replace(NF, "/", "\"))
             NP = Len(NF)
-            NI = InStr(NF2AM, "\")
+            NI = InStr(NFRev, "\")
 
             Aus = ""
             ' NP-NI keeps everything before the last separator. "C:\dir\f.txt" gives 12-6=6
