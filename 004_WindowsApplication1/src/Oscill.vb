@@ -904,7 +904,7 @@ Module Oscill
         Dim ug2m As Double
         Dim ug2Med As Double
         Dim ug2 As Double
-        Dim tuut As Double
+        Dim tta As Double
 
 
         Dim t As Double
@@ -939,7 +939,7 @@ Module Oscill
 
         Do While t <= tg(nCop) And i < nCopC
 
-            tuut = y
+            tta = y
             ug2ta = ug2m
             ug2Med = 0
 
@@ -947,8 +947,8 @@ Module Oscill
             ' exceeds the last time, j stays within the record.
             Do While tg(j) < t
 
-                ug2Med = ug2Med + (u2g(j) + ug2ta) * (tg(j) - tuut) / 2
-                tuut = tg(j)
+                ug2Med = ug2Med + (u2g(j) + ug2ta) * (tg(j) - tta) / 2
+                tta = tg(j)
                 ug2ta = u2g(j)
                 j = j + 1
 
@@ -956,8 +956,8 @@ Module Oscill
 
             ' Linear interpolation gives the value at the window end and closes the last partial
             ' trapezoid.
-            ug2 = ug2ta + (u2g(j) - ug2ta) * (t - tuut) / (tg(j) - tuut)
-            ug2Med = ug2Med + (ug2 + ug2ta) * (t - tuut) / 2
+            ug2 = ug2ta + (u2g(j) - ug2ta) * (t - tta) / (tg(j) - tta)
+            ug2Med = ug2Med + (ug2 + ug2ta) * (t - tta) / 2
             i = i + 1
             tgC(i) = t - dt / 2
             u2gC(i) = ug2Med / dt
