@@ -118,12 +118,11 @@ Module Main
                 ' Case b fills rows nEleCls+1 to nEleCls+nAlfa, that is 101 to 150. The arrays are
                 ' filled to the end only because nEleCls + nAlfa equals nPun.
                 ipun1 = ipun + nEleCls
-                ' yF is the strain at the lower edge. It rises from EpsC2/nAlfa to EpsC2, reached
-                ' at the last step. With Chi and Eps_G
-                ' below, the strain at y = Xu/14 stays at EpsC2 and the top edge gets EpsC2 +
-                ' 0.75*(EpsC2 - yF). Example: yF = 0.001 gives 0.00275 on top and 0.001 at the
-                ' bottom. As yF tends to 0 this becomes 0.0035 and 0, the last state of case a, so
-                ' the two cases join.
+                ' yF is the strain at the lower edge. It rises from EpsC2/nAlfa to EpsC2, reached at
+                ' the last step. With Chi and Eps_G below, the strain at y = Xu/14 stays at EpsC2 and
+                ' the top edge gets EpsC2 + 0.75*(EpsC2 - yF). Example: yF = 0.001 gives 0.00275 on
+                ' top and 0.001 at the bottom. As yF tends to 0 this becomes 0.0035 and 0, the last
+                ' state of case a, so the two cases join.
                 yF = EpsC2 * ipun / nAlfa
                 Chi = 1.75 * (EpsC2 - yF) / Xu
                 Eps_G = EpsC2 - Chi * Xu / 14
@@ -169,9 +168,9 @@ Module Main
         For numDiagr As Int16 = 1 To 3
             Dim N As Single
             N = N0(numDiagr) * 1000
-            ' N is the axial force of the cut, N0 being in kN. Both end rows have
-            ' uniform strain, so their axial force is the same at every angle and checking alfa = 0 covers
-            ' them all. Outside that range the whole curve is written as zero.
+            ' N is the axial force of the cut, N0 being in kN. Both end rows have uniform strain, so
+            ' their axial force is the same at every angle and checking alfa = 0 covers them all.
+            ' Outside that range the whole curve is written as zero.
             If N < Ccz(0, 0) + Cz(0, 0) Or N > Ccz(0, nPun) + Cz(0, nPun) Then
                 '####################################################################
                 'Proiezione dominio lungo diagonale (diagramma di interazione lineare)
@@ -186,8 +185,8 @@ Module Main
                 '####################################################################
                 For alfa = 0 To nAlfa
                     For ipun = 1 To nPun
-                        ' Takes the first point whose axial force exceeds N and interpolates Mx and My
-                        ' linearly in it from the previous point. This assumes it grows with ipun
+                        ' Takes the first point whose axial force exceeds N and interpolates Mx and
+                        ' My linearly in it from the previous point. This assumes it grows with ipun
                         ' along each angle.
                         If N < Ccz(alfa, ipun) + Cz(alfa, ipun) Then
                             CAxAdim(alfa) = ValInterpolato(Ccz(alfa, ipun - 1) + Cz(alfa, ipun - 1), Ccx(alfa, ipun - 1) + Cx(alfa, ipun - 1), _
