@@ -6,7 +6,7 @@ Public Class DatiDuttilità
 
         rTxt.Text = Val_Null(Legame.r)
 
-        ' Any TipoNL other than 2 selects the Takeda-Otani model, and only that model shows alfa
+        ' Any TipoNL other than ElastoPlastico selects the Takeda-Otani model, and only that model shows alfa
         ' and beta.
         If Legame.TipoNL = ElastoPlastico Then
             compBtn1.Checked = True

@@ -5,7 +5,7 @@ Public Class DatiNonLin
         tmpR = Legame.r
         tmpAlfa = Legame.alfa
         tmpBeta = Legame.beta
-        ' TipoNL 2 is elasto-plastic and 3 is Takeda-Otani; any other value leaves the designer
+        ' TipoNL is ElastoPlastico or Takeda; any other value leaves the designer
         ' default, compBtn1.
         If Legame.TipoNL = ElastoPlastico Then
             compBtn1.Checked = True

@@ -58,7 +58,7 @@ Public Class DatiOscill
             Definizioni.Legame.kEl = (2 * Math.PI / Definizioni.periodo) ^ 2 * Definizioni.m
             If Definizioni.Legame.TipoLegame <> Elastico Then
                 ' The incremental stiffness stays the ratio r times the new elastic stiffness,
-                ' except for TipoLegame 1.
+                ' except for TipoLegame Elastico.
                 Definizioni.Legame.kIncr = Definizioni.Legame.r * Definizioni.Legame.kEl
             End If
         End If

@@ -23,7 +23,7 @@ Public Class DatiResistenza
         tmpFy = DatiRes.Fy
         tmpq = DatiRes.q
         rTxt.Text = Val_Null(Legame.r)
-        ' Only TipoNL = 2 hides alfa and beta; any other value shows them.
+        ' Only TipoNL = ElastoPlastico hides alfa and beta; any other value shows them.
         If Legame.TipoNL = ElastoPlastico Then
             compBtn1.Checked = True
             compBtn2.Checked = False

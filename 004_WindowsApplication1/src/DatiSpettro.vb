@@ -34,8 +34,8 @@ Public Class DatiSpettro
             smorzChk.Checked = smorzFisso
             DuttTxt.Text = Val_Null(dutt)
             rTxt.Text = Val_Null(Legame.r)
-            ' TipoLegame 2 is elastic-plastic and 3 is Takeda-Otani. Alfa and beta are loaded only
-            ' for 3.
+            ' TipoLegame is ElastoPlastico or Takeda. Alfa and beta are loaded only
+            ' for Takeda.
             If Legame.TipoLegame = ElastoPlastico Then
                 compBtn1.Checked = True
                 compBtn2.Checked = False
@@ -88,7 +88,7 @@ Public Class DatiSpettro
             Exit Sub
         End If
 
-        ' When TipoLegame is 1, only the damping is checked and saved. The ductility and model
+        ' When TipoLegame is Elastico, only the damping is checked and saved. The ductility and model
         ' parameters are left untouched.
         If Legame.TipoLegame = Elastico Then GoTo no_legame
         ' Ductility is range-checked for both nonlinear models. Val gives 0 for empty or

@@ -50,8 +50,8 @@ Private Sub Start_Load(ByVal sender As Object, ByVal e As System.EventArgs) Hand
     ' definisce legame costitutivo
     Legame.TipoLegame = Elastico   ' lineare
     ' TipoNL is the law used whenever a nonlinear command runs; TipoLegame switches between it and
-    ' 1.
-    Legame.TipoNL = ElastoPlastico       ' legame non lineare standard
+    ' Elastico.
+    Legame.TipoNL = ElastoPlastico   ' legame non lineare standard
     Legame.r = 0
     Legame.alfa = 0.3
     Legame.beta = 0.6
@@ -532,7 +532,7 @@ Private Sub SpettroDuttMnu_Click(ByVal sender As Object, ByVal e As System.Event
 End Sub
 
 ''' <summary>
-''' Computes one spectrum per record: elastic when TipoLegame is 1, otherwise for the ductility
+''' Computes one spectrum per record: elastic when TipoLegame is Elastico, otherwise for the ductility
 ''' dutt. Callers set TipoLegame first and redraw afterwards.
 ''' </summary>
 Sub DeterminaSpettro()
